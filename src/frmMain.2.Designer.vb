@@ -1,0 +1,51 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmenuEdit As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmenuEditNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmenueditEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmenueditdelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmenuEditPrograms As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmenuPNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmenupEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmenuPDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmenuPStart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmenupStop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmenupload As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmenupunload As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmenupcopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SystemCommand As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RestartMicroControllerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearFilesystemAndRestartToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnusepcopy As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnupSepload As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TestToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CANStatisticsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpdateFirmwareToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpdateFirmwareToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MCResetCommandsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ForceRestartOfXC05ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ForceRestartAndClearFilesystemToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShowCANStatisticsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents UpdateFirmwareToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cMenuModelica As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cMenuModelicaAddModel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cMenuModelicaDeleteModel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cMenuModelicaVars As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cMenuModelicaEditModel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LogTimer As System.Windows.Forms.Timer
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cMenuPython As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents pyAddScript As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PyEditScript As System.Windows.Forms.ToolStripMenuItem
+End Class
