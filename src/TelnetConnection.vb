@@ -140,7 +140,7 @@ Friend Class TelnetConnection
         LogMessLog(str1)
         tcp.SendData(LastCommandString)
     End Sub
-    Public Sub SendCommandSync(ByVal CommandNr As Integer, ByVal str1 As String, ByVal CommandTimeOut As Integer, ByRef ErrID As Integer, ByRef ErrText As String, ByRef DataString As String, ByRef owner As Form, ByRef WaitString As String, ByRef ShowSend As Boolean, Optional ByRef WaitErrTable As Object = Nothing, Optional ByRef WaitStart As Object = Nothing, Optional ByRef LookForPassword As Object = Nothing)
+    Public Sub SendCommandSync(ByVal CommandNr As Integer, ByVal str1 As String, ByVal CommandTimeOut As Integer, ByRef ErrID As Integer, ByRef ErrText As String, ByRef DataString As String, ByRef owner As Form, ByRef WaitString As String, Optional ByRef ShowSend As Boolean = False, Optional ByRef WaitErrTable As Object = Nothing, Optional ByRef WaitStart As Object = Nothing, Optional ByRef LookForPassword As Object = Nothing)
         On Error Resume Next
         Reset_Renamed = False
         mShowSend = ShowSend

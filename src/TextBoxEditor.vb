@@ -203,13 +203,17 @@ Public Class TextBoxCodeEditor : Inherits RichTextBox
         End Set
     End Property
 
+    ' user32 scroll calls do not exist under Mono: the position is the first visible character.
     Friend Property VScrollPos() As Int32
         Private Get
-            Return GetScrollPos(Handle, SB_VERT)
+            Return GetCharIndexFromPosition(New Point(0, 0))
         End Get
         Set(ByVal value As Int32)
-            SetScrollPos(Handle, SB_VERT, value, True)
-            PostMessageA(Handle, WM_VSCROLL, SB_THUMBPOSITION + &H10000 * value, 0)
+            ' Scroll to the end and back so that character comes to the top, then restore the selection.
+            Dim selStart As Integer = SelectionStart, selLength As Integer = SelectionLength
+            [Select](TextLength, 0) : ScrollToCaret()
+            [Select](value, 0) : ScrollToCaret()
+            [Select](selStart, selLength)
         End Set
     End Property
 

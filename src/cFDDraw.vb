@@ -211,6 +211,16 @@ Friend Class cFDDraw
         yret = Y
     End Sub
 
+    ''' <summary>
+    ''' Handle of pct when the cursor is over pct and over none of its visible child controls,
+    ''' otherwise 0: what user32 WindowFromPoint gave the handlers, which Mono lacks.
+    ''' </summary>
+    Private Function WindowFromCursor() As Integer
+        Dim pt As Point = pct.PointToClient(Control.MousePosition)
+        If pct.ClientRectangle.Contains(pt) AndAlso pct.GetChildAtPoint(pt, GetChildAtPointSkip.Invisible) Is Nothing Then Return pct.Handle.ToInt32
+        Return 0
+    End Function
+
     Public Function GotoPage(ByVal ProgID As Byte, ByVal BlockID As Byte, ByVal ModuleID As Byte)
         On Error Resume Next
 
@@ -240,14 +250,14 @@ Friend Class cFDDraw
 
         blnIsClicked = IsClicked
         IsClicked = False
-        modDraw.GetCursorPos(p)
-        Dim wHandle As Integer = modDraw.WindowFromPoint(p.X, p.Y)
+        p.X = Control.MousePosition.X : p.Y = Control.MousePosition.Y
+        Dim wHandle As Integer = WindowFromCursor()
 
         ' Unlike the other handlers, this one does not stop when the window under the cursor is
         ' not pct. That lets clicks on lbl and lbl2, which cover pct, still reach the hit test.
         If wHandle <> pct.Handle.ToInt32 Then
         End If
-        modDraw.ScreenToClient(pct.Handle.ToInt32, p)
+        p.X = pct.PointToClient(Control.MousePosition).X : p.Y = pct.PointToClient(Control.MousePosition).Y
         X = p.X
         Y = p.Y
         If LineMode = MODE_LINE_DRAWING Then
@@ -484,14 +494,14 @@ Friend Class cFDDraw
 
         If Started = 0 Then Exit Sub
 
-        modDraw.GetCursorPos(p)
-        Dim wHandle As Integer = modDraw.WindowFromPoint(p.X, p.Y)
+        p.X = Control.MousePosition.X : p.Y = Control.MousePosition.Y
+        Dim wHandle As Integer = WindowFromCursor()
 
         If wHandle <> pct.Handle.ToInt32 Then
             Exit Sub
         End If
 
-        modDraw.ScreenToClient(pct.Handle.ToInt32, p)
+        p.X = pct.PointToClient(Control.MousePosition).X : p.Y = pct.PointToClient(Control.MousePosition).Y
         X2 = p.X
         Y2 = p.Y
         GetXY(X2, Y2, X1, Y1)
@@ -1019,8 +1029,8 @@ Friend Class cFDDraw
         blnIsClicked = IsClicked
         If blnIsClicked = False Then Exit Sub
 
-        modDraw.GetCursorPos(p)
-        wHandle = modDraw.WindowFromPoint(p.X, p.Y)
+        p.X = Control.MousePosition.X : p.Y = Control.MousePosition.Y
+        wHandle = WindowFromCursor()
 
         If wHandle <> pct.Handle.ToInt32 Then
             If txtEdit.Visible Then
@@ -1028,7 +1038,7 @@ Friend Class cFDDraw
             End If
             Exit Sub
         End If
-        modDraw.ScreenToClient(pct.Handle.ToInt32, p)
+        p.X = pct.PointToClient(Control.MousePosition).X : p.Y = pct.PointToClient(Control.MousePosition).Y
         X = p.X
         Y = p.Y
         Dim Xw As Integer
@@ -1669,9 +1679,10 @@ Friend Class cFDDraw
         TT = modFDLib.SetScale(FD_ScaleFactor)
         Dim G As System.Drawing.Graphics
         G = pct.CreateGraphics()
-        modFDLib.Init_Windows(G.GetHdc().ToInt32, pct.Handle.ToInt32)
+        Dim hdc As Integer = G.GetHdc().ToInt32
+        modFDLib.Init_Windows(hdc, pct.Handle.ToInt32)
 
-        modFDLib.SetFirstDocFileBytes(FDBytes(0), SZ, pct.CreateGraphics.GetHdc.ToInt32, OldSize, NewSize)
+        modFDLib.SetFirstDocFileBytes(FDBytes, SZ, hdc, OldSize, NewSize)
         G.ReleaseHdc()
         ' Page numbers start at 2. With LargeChange 1, every page up to NewSize can be reached.
         scrPage.Minimum = 2
@@ -1951,10 +1962,10 @@ Friend Class cFDDraw
             Dim hdc As IntPtr
             Dim ResOK As Integer
 
-            hdc = g.GetHdc.ToInt32
+            hdc = g.GetHdc
             ' Flag 1 scales the whole page into the client area. Flag 0 draws at full size shifted
             ' by the negative scroll offsets.
-            ResOK = modFDLib.DrawWindow(scrPage.Value, hdc.ToInt32, 1, 0, 0, pct.ClientRectangle.Width, pct.ClientRectangle.Height)
+            ResOK = modFDLib.DrawWindow(scrPage.Value, hdc, 1, 0, 0, pct.ClientRectangle.Width, pct.ClientRectangle.Height)
             ' The device context must be released before drawing on g again with GDI+.
             g.ReleaseHdc()
             ' RedrawSelected2 rebuilds LogInfo, which CheckLogLabels reads, so it must run first.
@@ -1968,7 +1979,7 @@ Friend Class cFDDraw
             Dim ResOK As Integer
 
             hdc = g.GetHdc
-            ResOK = modFDLib.DrawWindow(scrPage.Value, hdc.ToInt32, 0, 0 - CInt(OffsetX), 0 - CInt(OffsetY), pct.ClientRectangle.Width, pct.ClientRectangle.Height)
+            ResOK = modFDLib.DrawWindow(scrPage.Value, hdc, 0, 0 - CInt(OffsetX), 0 - CInt(OffsetY), pct.ClientRectangle.Width, pct.ClientRectangle.Height)
             g.ReleaseHdc()
             RedrawSelected2(g)
             pptct = pct
@@ -2084,11 +2095,11 @@ Friend Class cFDDraw
         Dim wHandle As Integer
         Dim r As FDClickRet
 
-        modDraw.GetCursorPos(p)
-        wHandle = modDraw.WindowFromPoint(p.X, p.Y)
+        p.X = Control.MousePosition.X : p.Y = Control.MousePosition.Y
+        wHandle = WindowFromCursor()
 
         If wHandle <> pct.Handle.ToInt32 Then Exit Function
-        modDraw.ScreenToClient(pct.Handle.ToInt32, p)
+        p.X = pct.PointToClient(Control.MousePosition).X : p.Y = pct.PointToClient(Control.MousePosition).Y
         X = p.X
         Y = p.Y
         GetXY(X, Y, XL, YL)

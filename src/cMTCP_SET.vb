@@ -52,17 +52,17 @@ Friend Class cMTCP_SET
         End Set
     End Property
     ''' <summary>
-    ''' 50 entries, indices 0-49. An index out of range reads Nothing.
+    ''' 50 entries, indices 0-49. An index out of range reads an empty entry.
     ''' </summary>
-    Private m_entry(49) As cMTCP_SET_ENTRY 'MTCP_SET_DEST
-    Public Property Entry(ByVal i As Integer) As cMTCP_SET_ENTRY
+    Private m_entry(49) As ds_mtcp_set_entry 'MTCP_SET_DEST
+    Public Property Entry(ByVal i As Integer) As ds_mtcp_set_entry
         Get
             On Error Resume Next
-            Dim o As cMTCP_SET_ENTRY = Nothing
+            Dim o As ds_mtcp_set_entry = Nothing
             o = m_entry(i)
             Entry = o
         End Get
-        Set(ByVal Value As cMTCP_SET_ENTRY)
+        Set(ByVal Value As ds_mtcp_set_entry)
             On Error Resume Next
             m_entry(i) = Nothing
             m_entry(i) = Value
@@ -75,7 +75,7 @@ Friend Class cMTCP_SET
         On Error Resume Next
         Dim i As Integer
         For i = 0 To 49
-            Entry(i) = New cMTCP_SET_ENTRY
+            Entry(i) = New ds_mtcp_set_entry
         Next i
     End Sub
     Public Sub New()

@@ -70,7 +70,7 @@ Partial Friend Class frmMain
                 End If
                 bResult = True
 
-                If CurrentUnit.Modelica.ModelListUpdated = False Then
+                If CurrentUnit.ModelListUpdated = False Then
                     tg = ExecuteCommand(62, t, Me, 1792, "/home/pi/projects/modelica/modellist")
                     If tg <> 0 Then Exit Sub
                 End If

@@ -179,7 +179,7 @@ Partial Friend Class frmMain
 
         ' With nothing focused the error is skipped and strr1 does not match, so no command is
         ' sent.
-        strr1 = GetObjectName(lv.FocusedItem.Tag, tv.SelectedNode)
+        strr1 = GetObjectName()
 
 
         If strr1 = "CPROGRAM" Then

@@ -61,51 +61,51 @@ Partial Friend Class frmMain
             ' kB".
             lvit.SubItems.Item(1).Text = VB6.Format(MCMEM.GlobalMem.Used / 1024, "0.0") & " kB"
         Else
-            lvit.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.GlobalMem.Used / 1024, "0.0") & " kB"))
+            lvit.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.GlobalMem.Used / 1024, "0.0") & " kB"))
         End If
         If lvit.SubItems.Count > 2 Then
             lvit.SubItems.Item(2).Text = VB6.Format(MCMEM.GlobalMem.Tot / 1024, "0.0") & " kB"
         Else
-            lvit.SubItems.Insert(2, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.GlobalMem.Tot / 1024, "0.0") & " kB"))
+            lvit.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.GlobalMem.Tot / 1024, "0.0") & " kB"))
         End If
         If lvit.SubItems.Count > 3 Then
             lvit.SubItems.Item(3).Text = VB6.Format(MCMEM.GlobalMem.Used / MCMEM.GlobalMem.Tot * 100, "0.0") & " %"
         Else
-            lvit.SubItems.Insert(3, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.GlobalMem.Used / MCMEM.GlobalMem.Tot * 100, "0.0") & " %"))
+            lvit.SubItems.Insert(3, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.GlobalMem.Used / MCMEM.GlobalMem.Tot * 100, "0.0") & " %"))
         End If
         lvit = Nothing
         lvit = lv.Items.Add("Battery database memory", "r5")
         If lvit.SubItems.Count > 1 Then
             lvit.SubItems.Item(1).Text = VB6.Format(MCMEM.Battery.Used / 1024, "0.0") & " kB"
         Else
-            lvit.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.Battery.Used / 1024, "0.0") & " kB"))
+            lvit.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.Battery.Used / 1024, "0.0") & " kB"))
         End If
         If lvit.SubItems.Count > 2 Then
             lvit.SubItems.Item(2).Text = VB6.Format(MCMEM.Battery.Tot / 1024, "0.0") & " kB"
         Else
-            lvit.SubItems.Insert(2, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.Battery.Tot / 1024, "0.0") & " kB"))
+            lvit.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.Battery.Tot / 1024, "0.0") & " kB"))
         End If
         If lvit.SubItems.Count > 3 Then
             lvit.SubItems.Item(3).Text = VB6.Format(MCMEM.Battery.Used / MCMEM.Battery.Tot * 100, "0.0") & " %"
         Else
-            lvit.SubItems.Insert(3, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.Battery.Used / MCMEM.Battery.Tot * 100, "0.0") & " %"))
+            lvit.SubItems.Insert(3, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.Battery.Used / MCMEM.Battery.Tot * 100, "0.0") & " %"))
         End If
         lvit = Nothing
         lvit = lv.Items.Add("Local database memory", "r5")
         If lvit.SubItems.Count > 1 Then
             lvit.SubItems.Item(1).Text = VB6.Format(MCMEM.LocalComm.Used / 1024, "0.0") & " kB"
         Else
-            lvit.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.LocalComm.Used / 1024, "0.0") & " kB"))
+            lvit.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.LocalComm.Used / 1024, "0.0") & " kB"))
         End If
         If lvit.SubItems.Count > 2 Then
             lvit.SubItems.Item(2).Text = VB6.Format(MCMEM.LocalComm.Tot / 1024, "0.0") & " kB"
         Else
-            lvit.SubItems.Insert(2, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.LocalComm.Tot / 1024, "0.0") & " kB"))
+            lvit.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.LocalComm.Tot / 1024, "0.0") & " kB"))
         End If
         If lvit.SubItems.Count > 3 Then
             lvit.SubItems.Item(3).Text = VB6.Format(MCMEM.LocalComm.Used / MCMEM.LocalComm.Tot * 100, "0.0") & " %"
         Else
-            lvit.SubItems.Insert(3, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.LocalComm.Used / MCMEM.LocalComm.Tot * 100, "0.0") & " %"))
+            lvit.SubItems.Insert(3, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.LocalComm.Used / MCMEM.LocalComm.Tot * 100, "0.0") & " %"))
         End If
         lvit = Nothing
         lvit = lv.Items.Add("Total source memory", "r5")
@@ -115,17 +115,17 @@ Partial Friend Class frmMain
             ' and "75.0 %".
             lvit.SubItems.Item(1).Text = VB6.Format((MCMEM.FreeSource.Tot - MCMEM.FreeSource.Used) / 1024, "0.0") & " kB"
         Else
-            lvit.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, VB6.Format((MCMEM.FreeSource.Tot - MCMEM.FreeSource.Used) / 1024, "0.0") & " kB"))
+            lvit.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, VB6.Format((MCMEM.FreeSource.Tot - MCMEM.FreeSource.Used) / 1024, "0.0") & " kB"))
         End If
         If lvit.SubItems.Count > 2 Then
             lvit.SubItems.Item(2).Text = VB6.Format(MCMEM.FreeSource.Tot / 1024, "0.0") & " kB"
         Else
-            lvit.SubItems.Insert(2, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.FreeSource.Tot / 1024, "0.0") & " kB"))
+            lvit.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.FreeSource.Tot / 1024, "0.0") & " kB"))
         End If
         If lvit.SubItems.Count > 3 Then
             lvit.SubItems.Item(3).Text = VB6.Format((MCMEM.FreeSource.Tot - MCMEM.FreeSource.Used) / MCMEM.FreeSource.Tot * 100, "0.0") & " %"
         Else
-            lvit.SubItems.Insert(3, New ListViewItem.ListViewSubItem(, VB6.Format((MCMEM.FreeSource.Tot - MCMEM.FreeSource.Used) / MCMEM.FreeSource.Tot * 100, "0.0") & " %"))
+            lvit.SubItems.Insert(3, New ListViewItem.ListViewSubItem(Nothing, VB6.Format((MCMEM.FreeSource.Tot - MCMEM.FreeSource.Used) / MCMEM.FreeSource.Tot * 100, "0.0") & " %"))
         End If
 
         lvit = Nothing
@@ -133,17 +133,17 @@ Partial Friend Class frmMain
         If lvit.SubItems.Count > 1 Then
             lvit.SubItems.Item(1).Text = VB6.Format((MCMEM.FreeRWM.Tot - MCMEM.FreeRWM.Used) / 1024, "0.0") & " kB"
         Else
-            lvit.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, VB6.Format((MCMEM.FreeRWM.Tot - MCMEM.FreeRWM.Used) / 1024, "0.0") & " kB"))
+            lvit.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, VB6.Format((MCMEM.FreeRWM.Tot - MCMEM.FreeRWM.Used) / 1024, "0.0") & " kB"))
         End If
         If lvit.SubItems.Count > 2 Then
             lvit.SubItems.Item(2).Text = VB6.Format(MCMEM.FreeRWM.Tot / 1024, "0.0") & " kB"
         Else
-            lvit.SubItems.Insert(2, New ListViewItem.ListViewSubItem(, VB6.Format(MCMEM.FreeRWM.Tot / 1024, "0.0") & " kB"))
+            lvit.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(MCMEM.FreeRWM.Tot / 1024, "0.0") & " kB"))
         End If
         If lvit.SubItems.Count > 3 Then
             lvit.SubItems.Item(3).Text = VB6.Format((MCMEM.FreeRWM.Tot - MCMEM.FreeRWM.Used) / MCMEM.FreeRWM.Tot * 100, "0.0") & " %"
         Else
-            lvit.SubItems.Insert(3, New ListViewItem.ListViewSubItem(, VB6.Format((MCMEM.FreeRWM.Tot - MCMEM.FreeRWM.Used) / MCMEM.FreeRWM.Tot * 100, "0.0") & " %"))
+            lvit.SubItems.Insert(3, New ListViewItem.ListViewSubItem(Nothing, VB6.Format((MCMEM.FreeRWM.Tot - MCMEM.FreeRWM.Used) / MCMEM.FreeRWM.Tot * 100, "0.0") & " %"))
         End If
 
         AdjustColumnsLV(lv, Me)
@@ -198,7 +198,7 @@ Partial Friend Class frmMain
         If lvprot.SubItems.Count > 1 Then
             lvprot.SubItems.Item(1).Text = ""
         Else
-            lvprot.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, ""))
+            lvprot.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, ""))
         End If
         ' Only the length of each password reaches the list, as a row of asterisks. Len of an
         ' empty or Nothing string gives 0, which leaves the cell empty.
@@ -206,7 +206,7 @@ Partial Friend Class frmMain
         If lvprot.SubItems.Count > 2 Then
             lvprot.SubItems.Item(2).Text = New String("*"c, pwlen)
         Else
-            lvprot.SubItems.Insert(2, New ListViewItem.ListViewSubItem(, New String("*"c, pwlen)))
+            lvprot.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, New String("*"c, pwlen)))
         End If
 
         lvprot = lv.Items.Add("R2", "System connect", ("r5"))
@@ -214,13 +214,13 @@ Partial Friend Class frmMain
         If lvprot.SubItems.Count > 1 Then
             lvprot.SubItems.Item(1).Text = CurrentUnit.SystemData.UserCon
         Else
-            lvprot.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, CurrentUnit.SystemData.UserCon))
+            lvprot.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, CurrentUnit.SystemData.UserCon))
         End If
         pwlen = Len(CurrentUnit.SystemData.PWCon)
         If lvprot.SubItems.Count > 2 Then
             lvprot.SubItems.Item(2).Text = New String("*"c, pwlen)
         Else
-            lvprot.SubItems.Insert(2, New ListViewItem.ListViewSubItem(, New String("*"c, pwlen)))
+            lvprot.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, New String("*"c, pwlen)))
         End If
 
         lvprot = lv.Items.Add("R3", "Serial IP connect", ("r5"))
@@ -228,13 +228,13 @@ Partial Friend Class frmMain
         If lvprot.SubItems.Count > 1 Then
             lvprot.SubItems.Item(1).Text = CurrentUnit.SystemData.UserSlip
         Else
-            lvprot.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, CurrentUnit.SystemData.UserSlip))
+            lvprot.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, CurrentUnit.SystemData.UserSlip))
         End If
         pwlen = Len(CurrentUnit.SystemData.PWSlip)
         If lvprot.SubItems.Count > 2 Then
             lvprot.SubItems.Item(2).Text = New String("*"c, pwlen)
         Else
-            lvprot.SubItems.Insert(2, New ListViewItem.ListViewSubItem(, New String("*"c, pwlen)))
+            lvprot.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, New String("*"c, pwlen)))
         End If
         AdjustColumnsLV(lv, Me)
     End Sub
@@ -259,7 +259,7 @@ Partial Friend Class frmMain
                 lvdate.SubItems.Item(1).Text = CurrentUnit.SystemData.SystemDate
             Else
 
-                lvdate.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, CurrentUnit.SystemData.SystemDate))
+                lvdate.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, CurrentUnit.SystemData.SystemDate))
             End If
         End If
         AdjustColumnsLV(lv, Me)
@@ -285,7 +285,7 @@ Partial Friend Class frmMain
             If lvdate.SubItems.Count > 1 Then
                 lvdate.SubItems.Item(1).Text = GlobalFileSave.SrecDump.LastUpdated
             Else
-                lvdate.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, GlobalFileSave.SrecDump.LastUpdated))
+                lvdate.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, GlobalFileSave.SrecDump.LastUpdated))
             End If
             Dim bsize As Integer
             ' The size is shown in Kb with one decimal. For example, 2048 gives "2.0Kb".
@@ -293,19 +293,19 @@ Partial Friend Class frmMain
             If lvdate.SubItems.Count > 2 Then
                 lvdate.SubItems.Item(2).Text = VB6.Format(bsize / 1024, "0.0") & "Kb"
             Else
-                lvdate.SubItems.Insert(2, New ListViewItem.ListViewSubItem(, VB6.Format(bsize / 1024, "0.0") & "Kb"))
+                lvdate.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, VB6.Format(bsize / 1024, "0.0") & "Kb"))
             End If
             If lvdate.SubItems.Count > 3 Then
                 lvdate.SubItems.Item(3).Text = GetControllertype(GlobalFileSave.ControllerINfo.ControllerType)
             Else
-                lvdate.SubItems.Insert(3, New ListViewItem.ListViewSubItem(, GetControllertype(GlobalFileSave.ControllerINfo.ControllerType)))
+                lvdate.SubItems.Insert(3, New ListViewItem.ListViewSubItem(Nothing, GetControllertype(GlobalFileSave.ControllerINfo.ControllerType)))
             End If
             If lvdate.SubItems.Count > 4 Then
                 ' The version is shown as "V" followed by major, minor and revision joined by
                 ' dots, such as "V3.1.2".
                 lvdate.SubItems.Item(4).Text = "V" & GlobalFileSave.ControllerINfo.VersionMajor & "." & GlobalFileSave.ControllerINfo.VersionMinor & "." & GlobalFileSave.ControllerINfo.VersionRevision
             Else
-                lvdate.SubItems.Insert(4, New ListViewItem.ListViewSubItem(, "V" & GlobalFileSave.ControllerINfo.VersionMajor & "." & GlobalFileSave.ControllerINfo.VersionMinor & "." & GlobalFileSave.ControllerINfo.VersionRevision))
+                lvdate.SubItems.Insert(4, New ListViewItem.ListViewSubItem(Nothing, "V" & GlobalFileSave.ControllerINfo.VersionMajor & "." & GlobalFileSave.ControllerINfo.VersionMinor & "." & GlobalFileSave.ControllerINfo.VersionRevision))
             End If
         Else
             lvdate = lv.Items.Add("No", "r5")
@@ -315,22 +315,22 @@ Partial Friend Class frmMain
                 ' These blank cells fill columns 1 to 4 so the inserts at index 5 and 6 below
                 ' still land in the battery backup columns. Insert needs an index no greater than
                 ' the current count.
-                lvdate.SubItems.Insert(1, New ListViewItem.ListViewSubItem(, ""))
+                lvdate.SubItems.Insert(1, New ListViewItem.ListViewSubItem(Nothing, ""))
             End If
             If lvdate.SubItems.Count > 2 Then
                 lvdate.SubItems.Item(2).Text = ""
             Else
-                lvdate.SubItems.Insert(2, New ListViewItem.ListViewSubItem(, ""))
+                lvdate.SubItems.Insert(2, New ListViewItem.ListViewSubItem(Nothing, ""))
             End If
             If lvdate.SubItems.Count > 3 Then
                 lvdate.SubItems.Item(3).Text = ""
             Else
-                lvdate.SubItems.Insert(3, New ListViewItem.ListViewSubItem(, ""))
+                lvdate.SubItems.Insert(3, New ListViewItem.ListViewSubItem(Nothing, ""))
             End If
             If lvdate.SubItems.Count > 4 Then
                 lvdate.SubItems.Item(4).Text = ""
             Else
-                lvdate.SubItems.Insert(4, New ListViewItem.ListViewSubItem(, ""))
+                lvdate.SubItems.Insert(4, New ListViewItem.ListViewSubItem(Nothing, ""))
             End If
         End If
 
@@ -340,26 +340,26 @@ Partial Friend Class frmMain
             If lvdate.SubItems.Count > 5 Then
                 lvdate.SubItems.Item(5).Text = "Yes"
             Else
-                lvdate.SubItems.Insert(5, New ListViewItem.ListViewSubItem(, "Yes"))
+                lvdate.SubItems.Insert(5, New ListViewItem.ListViewSubItem(Nothing, "Yes"))
             End If
 
             If lvdate.SubItems.Count > 6 Then
                 lvdate.SubItems.Item(6).Text = GlobalFileSave.BattDump.LastUpdated
             Else
-                lvdate.SubItems.Insert(6, New ListViewItem.ListViewSubItem(, GlobalFileSave.BattDump.LastUpdated))
+                lvdate.SubItems.Insert(6, New ListViewItem.ListViewSubItem(Nothing, GlobalFileSave.BattDump.LastUpdated))
             End If
         Else
             ' When there is no battery dump, both cells are left blank rather than showing "No".
             If lvdate.SubItems.Count > 5 Then
                 lvdate.SubItems.Item(5).Text = ""
             Else
-                lvdate.SubItems.Insert(5, New ListViewItem.ListViewSubItem(, ""))
+                lvdate.SubItems.Insert(5, New ListViewItem.ListViewSubItem(Nothing, ""))
             End If
 
             If lvdate.SubItems.Count > 6 Then
                 lvdate.SubItems.Item(6).Text = ""
             Else
-                lvdate.SubItems.Insert(6, New ListViewItem.ListViewSubItem(, ""))
+                lvdate.SubItems.Insert(6, New ListViewItem.ListViewSubItem(Nothing, ""))
             End If
         End If
 

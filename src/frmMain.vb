@@ -44,5 +44,5 @@ Partial Friend Class frmMain
 	Dim mRightButton As Integer 'right button in tree
 	Dim mDownProg As Integer 'down event in lv
 	Dim IsEdit As Boolean
-	Dim LogForm As Form4
+	Dim LogForm As frmLogTab
 End Class

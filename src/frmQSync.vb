@@ -61,7 +61,7 @@ Friend Class frmQSync
     ''' <summary>
     ''' sType 0 sets the range and shows the bar at lMin, 1 hides it, and 2 steps it by one.
     ''' </summary>
-    Public Sub UpdateProg(ByVal sType As Short, ByVal lMin As Integer, ByVal lMax As Integer)
+    Public Sub UpdateProg(ByVal sType As Short, Optional ByVal lMin As Integer = 0, Optional ByVal lMax As Integer = 0)
         On Error Resume Next
         Select Case sType
             Case 0

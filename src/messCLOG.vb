@@ -14,7 +14,12 @@ Friend Class messCLOG
 		Dim wSecond As Short
 		Dim wMilliseconds As Short
 	End Structure
-	Private Declare Sub GetLocalTime Lib "kernel32" (ByRef lpSystemTime As SYSTEMTIME)
+	' kernel32 GetLocalTime is not to be had under Mono: the fields come from Now.
+	Private Sub GetLocalTime(ByRef lpSystemTime As SYSTEMTIME)
+		Dim n As Date = Now
+		lpSystemTime.wYear = n.Year : lpSystemTime.wMonth = n.Month : lpSystemTime.wDay = n.Day : lpSystemTime.wDayOfWeek = n.DayOfWeek
+		lpSystemTime.wHour = n.Hour : lpSystemTime.wMinute = n.Minute : lpSystemTime.wSecond = n.Second : lpSystemTime.wMilliseconds = n.Millisecond
+	End Sub
 	
 	Private LogOn As Boolean
 	Private FileNum As Short

@@ -90,11 +90,12 @@ Module modLog
         Dim wSecond As Short
         Dim wMilliseconds As Short
     End Structure
-    ''' <summary>
-    ''' SYSTEMTIME must keep these eight 16-bit fields in this order, because GetLocalTime fills
-    ''' them by position.
-    ''' </summary>
-    Private Declare Sub GetLocalTime Lib "kernel32" (ByRef lpSystemTime As SYSTEMTIME)
+    ' kernel32 GetLocalTime is not to be had under Mono: the fields come from Now.
+    Private Sub GetLocalTime(ByRef lpSystemTime As SYSTEMTIME)
+        Dim n As Date = Now
+        lpSystemTime.wYear = n.Year : lpSystemTime.wMonth = n.Month : lpSystemTime.wDay = n.Day : lpSystemTime.wDayOfWeek = n.DayOfWeek
+        lpSystemTime.wHour = n.Hour : lpSystemTime.wMinute = n.Minute : lpSystemTime.wSecond = n.Second : lpSystemTime.wMilliseconds = n.Millisecond
+    End Sub
 
     '**************************************************************************************
     '*** There will be a user program to select the logs

@@ -1081,13 +1081,13 @@ Module modMain
         'Returns default values depending of DType
         On Error Resume Next
         Select Case DType
-            Case commgen.DTYPE_BOOL
+            Case SRECCONST.DTBOOL
                 Return False
-            Case commgen.DTYPE_INT16
+            Case SRECCONST.DTINT
                 Return CType(1, Short)
-            Case commgen.DTYPE_REAL
+            Case SRECCONST.DTFLOAT
                 Return 0.0F
-            Case commgen.DTYPE_TEXT
+            Case SRECCONST.DTTEXT
                 Return ""
         End Select
     End Function
@@ -1399,18 +1399,18 @@ Module modMain
         NewMMod.SetValueRaw(1, 3, 1, 0, "0")
         NewMMod.SetValueRaw(1, 3, 2, 0, "0")
 
-        ncount = mColModel.Count_rs(1, 2)
+        ncount = mColModel.N(1, 2)
         If ncount > 0 Then
             mDWire = NewMMod.GetDWire(1, 3, 3)
             mCol = New Collection : NewMMod.SetExpansions(mDWire, ncount, mCol)
         End If
 
-        ncount = mColModel.Count_rs(1, 1)
+        ncount = mColModel.N(1, 1)
         If ncount > 0 Then
             mDWire = NewMMod.GetDWire(1, 2, 1)
             mCol = New Collection : NewMMod.SetExpansions(mDWire, ncount, mCol)
         End If
-        ncount = mColModel.Count_rs(1, 0)
+        ncount = mColModel.N(1, 0)
         If ncount > 0 Then
             mDWire = NewMMod.GetDWire(1, 1, 1)
             mCol = New Collection : NewMMod.SetExpansions(mDWire, ncount, mCol)
@@ -1420,20 +1420,20 @@ Module modMain
         NewMMod.SetValueRaw(3, 1, 2, 0, "1")
         NewMMod.SetValueRaw(3, 4, 1, 0, mColModel.TagName)
 
-        ncount = mColModel.Count_rs(2, 2)
+        ncount = mColModel.N(2, 2)
         If ncount > 0 Then
             mDWire = Nothing
             mDWire = NewMMod.GetDWire(2, 3, 1)
             mCol = New Collection : NewMMod.SetExpansions(mDWire, ncount, mCol)
         End If
 
-        ncount = mColModel.Count_rs(2, 1)
+        ncount = mColModel.N(2, 1)
         If ncount > 0 Then
             mDWire = Nothing
             mDWire = NewMMod.GetDWire(2, 2, 2)
             mCol = New Collection : NewMMod.SetExpansions(mDWire, ncount, mCol)
         End If
-        ncount = mColModel.Count_rs(2, 0)
+        ncount = mColModel.N(2, 0)
         If ncount > 0 Then
             mDWire = Nothing
             mDWire = NewMMod.GetDWire(2, 1, 2)
@@ -1660,7 +1660,7 @@ Module modMain
         If Dir(AppSettingsPath & "\Mod.def", FileAttribute.Normal) <> "" Then
             ReadMod(AppSettingsPath & "\Mod.def")
         Else
-            If Dir(Application.StartupPath & "\Mod.def", FileAttribute.Normal) Then
+            If Dir(Application.StartupPath & "\Mod.def", FileAttribute.Normal) <> "" Then
                 ReadMod(Application.StartupPath & "\Mod.def")
             End If
         End If
@@ -1674,7 +1674,7 @@ Module modMain
     ''' </summary>
     Public Sub WriteModDefs()
         Dim sopt(1000) As Byte
-        Dim a() As Byte = System.Text.Encoding.ASCII.GetBytes(AppSettingsPath & "\mod.def")
+        Dim a() As Byte = System.Text.Encoding.ASCII.GetBytes(AppSettingsPath & "\Mod.def")
         On Error Resume Next
         ReDim Preserve a(a.GetUpperBound(0) + 1)
         a(a.GetUpperBound(0)) = 0
@@ -1682,7 +1682,7 @@ Module modMain
     End Sub
     Public Sub WriteModDefs2()
         Dim sopt(1000) As Byte
-        Dim a() As Byte = System.Text.Encoding.ASCII.GetBytes(Application.StartupPath & "\mod.def")
+        Dim a() As Byte = System.Text.Encoding.ASCII.GetBytes(Application.StartupPath & "\Mod.def")
         On Error Resume Next
         ReDim Preserve a(a.GetUpperBound(0) + 1)
         a(a.GetUpperBound(0)) = 0
@@ -1870,15 +1870,15 @@ Module modMain
         'Get Text
         On Error Resume Next
         Select Case Controller_type
-            Case Module_Types.BattControl
+            Case DriveTypes.BattControl
                 Return "XC01"
-            Case Module_Types.BattDist
+            Case DriveTypes.BattDist
                 Return "XC02"
-            Case Module_Types.LyncsPC
+            Case DriveTypes.LyncsPC
                 Return "XC03"
-            Case Module_Types.XC04
+            Case DriveTypes.XC04
                 Return "XC04"
-            Case Module_Types.XC05
+            Case DriveTypes.XC05
                 Return "XC05"
         End Select
         Return ""
@@ -1994,7 +1994,7 @@ Module modMain
                         mPage = New cPage
                         mPage.BlockID = tBlock.BlockID
                         mPage.ProgID = mProg.ProgID
-                        mPage.PageType = Page_Types.ModulePage
+                        mPage.PageType = ePageType.ptBlock
                         mPage.Description = .Description
 
                         tBlock.Pages.Add(mPage, , ,)

@@ -148,6 +148,7 @@ Module modSetup
     Public Const MODEL_VARFILE As Integer = 1793
     Public Const MODEL_REFFILE As Integer = 1794
     Public Const MODEL_OTHERFILE As Integer = 1795
+    Public Const FIRMWARE_FILE As Integer = 2048
 
     '//----- M-SET -----
     Public Const NMSET_MAXQUERYS As Integer = 50

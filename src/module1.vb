@@ -1194,7 +1194,7 @@ Module module1
     ''' message box. For unit 3 and program 12 the prompts are "3&gt;", "3:12&gt;", "3:12&gt;&gt;"
     ''' in edit mode and "3:12:&lt;Nr&gt;&gt;&gt;" in module edit.
     ''' </summary>
-    Public Function ExecuteCommand(ByRef cNr As Integer, ByRef t As TelnetConnection, ByRef lowner As Form, ByVal Nr As Integer, Optional ByRef strd As String = "", Optional ByRef obj As Object = Nothing, Optional ByRef isLocked As Object = Nothing, Optional ByRef ForceConnect As Object = Nothing, Optional ByRef PasswordProt As Object = Nothing) As Integer
+    Public Function ExecuteCommand(ByRef cNr As Integer, ByRef t As TelnetConnection, ByRef lowner As Form, Optional ByVal Nr As Integer = 0, Optional ByRef strd As String = "", Optional ByRef obj As Object = Nothing, Optional ByRef isLocked As Object = Nothing, Optional ByRef ForceConnect As Object = Nothing, Optional ByRef PasswordProt As Object = Nothing) As Integer
    
         Dim errnr As Integer
         Dim resp As String
