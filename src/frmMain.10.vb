@@ -30,6 +30,8 @@ Partial Friend Class frmMain
             Case 3
                 mnuDownload_Click(mnuDownload, New System.EventArgs())
         End Select
+        ' Under Mono a dialog shown from Shown leaves the form disabled when it closes.
+        Me.Enabled = True
     End Sub
 
     Private Sub frmMain_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
@@ -441,11 +443,12 @@ Partial Friend Class frmMain
 
     Private Sub mnuEdit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEdit.Click, cmenuEditPrograms.Opening
         Dim b As Boolean = ONLINE And GetObjectName() = "CPROGRAM"
-        For Each m As ToolStripMenuItem In New ToolStripMenuItem() {mnuProps, mnuCopyPr, mnuDelete, mnuPrun, mnuPStop, mnuPLoad, mnuPUnload, mnuPDOWN, cmenupEdit, cmenupcopy, cmenuPDelete, cmenuPStart, cmenupStop, cmenupload, cmenupunload}
+        For Each m As ToolStripMenuItem In New ToolStripMenuItem() {mnuProps, mnuDelete, mnuPrun, mnuPStop, mnuPLoad, mnuPUnload, mnuPDOWN, cmenupEdit, cmenuPDelete, cmenuPStart, cmenupStop, cmenupload, cmenupunload}
             m.Enabled = b
         Next
-        mnuNew.Enabled = ONLINE
-        cmenuPNew.Enabled = ONLINE
+        For Each m As ToolStripMenuItem In New ToolStripMenuItem() {mnuNew, cmenuPNew, mnuCopyPr, cmenupcopy}
+            m.Enabled = ONLINE
+        Next
     End Sub
 
     Private Sub mnuProps_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuProps.Click, cmenupEdit.Click, cmenueditEdit.Click
@@ -629,6 +632,7 @@ Partial Friend Class frmMain
         If ExecuteCommand(6, t, Me, p.nr) <> 0 Then Exit Sub
         If ExecuteCommand(9, t, Me, p.nr) <> 0 Then Exit Sub
         If ExecuteCommand(21, t, Me, 0, p.CreateEditString(False, False)) <> 0 Then Exit Sub
+        If ExecuteCommand(15, t, Me) <> 0 Then Exit Sub
         If ExecuteCommand(16, t, Me) <> 0 Then Exit Sub
         If ExecuteCommand(17, t, Me) <> 0 Then Exit Sub
         SetObjectDescription(p.nr, 0, 0, 0, 0, 0, p.Description)
@@ -665,6 +669,8 @@ Partial Friend Class frmMain
         cdlgOpen.FileName = ""
         If cdlgOpen.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
         Dim Paging As typPaging2 = GlobalFileSave.Paging
+        ' A copy of the table: GetFirstDocData replaces entries of the array in place.
+        Paging.Programs = GlobalFileSave.Paging.Programs.Clone()
         GetFirstDocData(cdlgOpen.FileName, CurrentUnit)
         ' Texts only: the page layout of the project stays as it was.
         If eventSender Is mnuInclude Then GlobalFileSave.Paging = Paging
