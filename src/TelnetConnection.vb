@@ -142,7 +142,9 @@ Friend Class TelnetConnection
     End Sub
     Public Sub SendCommandSync(ByVal CommandNr As Integer, ByVal str1 As String, ByVal CommandTimeOut As Integer, ByRef ErrID As Integer, ByRef ErrText As String, ByRef DataString As String, ByRef owner As Form, ByRef WaitString As String, Optional ByRef ShowSend As Boolean = False, Optional ByRef WaitErrTable As Object = Nothing, Optional ByRef WaitStart As Object = Nothing, Optional ByRef LookForPassword As Object = Nothing)
         On Error Resume Next
-        Reset_Renamed = False
+        ' A timed wait that the last reply ended is cancelled now, not on the next tick, so it
+        ' cannot end this command early.
+        If Reset_Renamed Then tmr2()
         mShowSend = ShowSend
         If tcp.IsConnected = False Then
             ErrID = 10000

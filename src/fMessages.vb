@@ -11,7 +11,7 @@ Friend Class fMessages
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub fMessages_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

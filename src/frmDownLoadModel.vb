@@ -52,8 +52,9 @@ Friend Class frmDownLoadModel
         lRet = MsgBox("Download and compile model ?", MsgBoxStyle.OkCancel + MsgBoxStyle.Question)
         If lRet = MsgBoxResult.Ok Then
             mblnSaved = True
-            ' Hiding ends ShowDialog, so ShowWIndow can then read the saved fields.
-            Me.Hide()
+            ' Setting DialogResult ends ShowDialog, so ShowWIndow can then read the saved fields
+            ' (under Mono a Hide would leave the other forms disabled).
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
 
@@ -78,7 +79,7 @@ Friend Class frmDownLoadModel
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         'cancel
         mblnSaved = False
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub OpenFileDialog1_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk

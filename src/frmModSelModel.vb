@@ -90,7 +90,7 @@ Friend Class frmModSelModel
             Dim lvit As ListViewItem
             lvit = lv.SelectedItems.Item(0)
             mString = lvit.Text
-            Me.Hide()
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
 
@@ -109,7 +109,7 @@ Friend Class frmModSelModel
 
     Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         mString = ""
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub frmModSelModel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

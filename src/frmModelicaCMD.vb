@@ -37,12 +37,12 @@ Friend Class frmModelicaCMD
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         mblnDownload = True
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         mblnDownload = False
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub frmModelicaCMD_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

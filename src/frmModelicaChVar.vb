@@ -76,12 +76,12 @@ Friend Class frmModelicaChVar
         Next
         If UpLoadFileToXC05(mt, Me, mModel.RefPath, System.Text.Encoding.UTF8.GetBytes(s)) <> 0 Then Exit Sub
         mblnSaved = True
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         mblnSaved = False
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub frmModelicaChVar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

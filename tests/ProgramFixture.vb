@@ -19,6 +19,7 @@ Friend Class ProgramFixture
     Public ReadOnly UnitRoot As String = Path.Combine(Path.GetTempPath(), "unit-" & Guid.NewGuid.ToString("N"))
     Public ReadOnly Answers As New Queue(Of Func(Of Form, Boolean))
     Public MessageBoxes As New List(Of String)
+    Public FtpProcess As Process
     Private WithEvents Closer As New Timer With {.Interval = 100}
 
     ''' <summary>Main's steps up to frmMain.ShowDialog (mcdraw.Init, whose native library can't
@@ -48,6 +49,9 @@ Friend Class ProgramFixture
         ReadMod(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Mod.def"))
         InitDefMods()
         InitShowModVect()
+        ' Mono's file dialogs open the folder used last, else the desktop: one that is gone would
+        ' stop them with a message box.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         Closer.Enabled = True
         frm = FirstGraph.My.MyProject.Forms.frmMain
     End Sub
@@ -66,18 +70,27 @@ Friend Class ProgramFixture
         End While
     End Sub
 
+    ' Below 32768: the client keeps the port in a Short (ssrvTCPClientText2.PortNr).
+    Private Shared ReadOnly Rnd As New Random
     Public Shared Function FreePort() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        FreePort = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        Do
+            Dim port As Integer = Rnd.Next(20000, 32000)
+            Try
+                Dim l As New TcpListener(IPAddress.Loopback, port)
+                l.Start()
+                l.Stop()
+                Return port
+            Catch ex As SocketException
+            End Try
+        Loop
     End Function
 
-    ''' <summary>Starts the unit stand-in and points the program's settings (Linfo.dat) at it.</summary>
-    Public Sub StartUnit()
+    ''' <summary>Starts the unit stand-in and points the program's settings (Linfo.dat) at it. Its UDP
+    ''' ports are the ones the program sends to (frmUDP2 37125, cMcCheck.MC_PORT).</summary>
+    Public Sub StartUnit(Optional ByVal Port As Integer = 0)
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "unit", "bin", "Debug", "net48", "unit.exe")
-        UnitPort = FreePort()
-        UnitProcess = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} -mc {2} -root ""{3}""", exe, UnitPort, FreePort(), UnitRoot)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        UnitPort = If(Port = 0, FreePort(), Port)
+        UnitProcess = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} -udp 37125 -mc {2} -root ""{3}""", exe, UnitPort, cMcCheck.MC_PORT, UnitRoot)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         UnitProcess.StandardOutput.ReadLine()
         AppSettingsPath = Application.LocalUserAppDataPath
         LastInfo.Host = "127.0.0.1"
@@ -91,14 +104,41 @@ Friend Class ProgramFixture
         FileClose(ff)
     End Sub
 
+    ''' <summary>Starts the unit's FTP server (stubs/unit/ftp.py, on Debian's pyftpdlib) on 127.0.0.1:21,
+    ''' the port of FTPComm's URL, with FTPComm's user and password; its login folder (FtpRoot) holds
+    ''' files/.</summary>
+    Public Sub StartFtp()
+        Dim script As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "unit", "ftp.py")
+        Directory.CreateDirectory(Path.Combine(FtpRoot, "files"))
+        FtpProcess = Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format("""{0}"" 21 ""{1}"" ""<ftp-user>"" ""<ftp-password>""", script, FtpRoot)) With {.UseShellExecute = False, .RedirectStandardError = True})
+        FtpProcess.BeginErrorReadLine()
+        For i As Integer = 1 To 100
+            Try
+                Using c As New TcpClient("127.0.0.1", 21)
+                End Using
+                Exit Sub
+            Catch ex As SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+    End Sub
+
+    Public ReadOnly Property FtpRoot() As String
+        Get
+            Return Path.Combine(UnitRoot, "ftp")
+        End Get
+    End Property
+
     ''' <summary>An answer that types FileName into the file dialog shown and presses its Open or
-    ''' Save button, as the user does.</summary>
+    ''' Save button, as the user does. The press comes after this tick, so that a message box the
+    ''' dialog opens (file exists, folder gone) is answered or closed too.</summary>
     Public Shared Function FileAnswer(ByVal FileName As String) As Func(Of Form, Boolean)
         Return Function(f)
                    If f.GetType.Name <> "DialogForm" Then Return False
                    Dim all As List(Of Control) = Descendants(f)
                    all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
-                   all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open" Or b.Text.Replace("&", "") = "Save").PerformClick()
+                   Dim b As Button = all.OfType(Of Button).First(Function(x) x.Text.Replace("&", "") = "Open" Or x.Text.Replace("&", "") = "Save")
+                   f.BeginInvoke(New MethodInvoker(AddressOf b.PerformClick))
                    Return True
                End Function
     End Function
@@ -128,7 +168,8 @@ Friend Class ProgramFixture
             If Answers.Count > 0 AndAlso Answers.Peek()(f) Then
                 Answers.Dequeue()
             ElseIf f.GetType.Name = "MessageBoxForm" Then
-                MessageBoxes.Add(f.Controls.OfType(Of Label).Select(Function(l) l.Text).FirstOrDefault())
+                ' Mono's message box draws its text itself (field msgbox_text).
+                MessageBoxes.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 f.Close()
             End If
         Next
@@ -144,6 +185,10 @@ Friend Class ProgramFixture
         If UnitProcess IsNot Nothing Then
             UnitProcess.Kill()
             UnitProcess.WaitForExit()
+        End If
+        If FtpProcess IsNot Nothing Then
+            FtpProcess.Kill()
+            FtpProcess.WaitForExit()
         End If
         If Directory.Exists(UnitRoot) Then Directory.Delete(UnitRoot, True)
     End Sub

@@ -28,6 +28,8 @@ Friend Class Session
     Private Loaded As SortedDictionary(Of Integer, MemoryStream)
     Private LoadNr As Integer
     Private LoadError As Boolean
+    ' After a B area load the unit's prompt has blanks around ">" (FirstGraph waits for "1 > ").
+    Private BLoaded As Boolean
 
     Private Shared ReadOnly ErrTexts As New Dictionary(Of Integer, String) From {
         {4, "Syntax error in command"}, {9, "Lowest level"}, {10, "Illegal command"},
@@ -105,6 +107,7 @@ Friend Class Session
 
     Private Function Prompt() As String
         Dim n As String = CStr(U.UnitNr)
+        If BLoaded Then BLoaded = False : Return n & " > "
         Select Case Level
             Case 2 : Return n & ":" & Prog & ">"
             Case 3 : Return n & ":" & Prog & ">>"
@@ -440,10 +443,13 @@ Friend Class Session
         If target = "B" Then
             U.BArea = Loaded.Values.SelectMany(Function(x) x.ToArray).ToArray
             Say("B area loaded, " & U.BArea.Length & " bytes")
+            BLoaded = True
             Exit Sub
         End If
         If target.StartsWith("f") Then
             Dim b() As Byte = If(Loaded.Count > 0, Loaded.Values.First.ToArray, New Byte() {})
+            ' Files by path are text: the NUL the client pads an odd length with is dropped.
+            If b.Length > 0 AndAlso b(b.Length - 1) = 0 Then ReDim Preserve b(b.Length - 2)
             WritePath(target.Substring(1), b)
             Exit Sub
         End If
@@ -478,9 +484,15 @@ Friend Class Session
         Dim lines As List(Of String) = File.ReadAllLines(listFile).Where(Function(l) l.Trim <> "" And Not l.StartsWith(tag & ";")).ToList
         lines.Add(tag & ";" & m.Groups(1).Value & ";" & Guid.NewGuid.ToString & ";;1;1;1")
         File.WriteAllText(listFile, String.Join(vbLf, lines) & vbLf)
-        For Each ext As String In {".var", ".ref"}
-            If Not File.Exists(Path.Combine(models, tag & ext)) Then File.WriteAllText(Path.Combine(models, tag & ext), "")
+        ' The model's variables go to <tag>.var (Name;Direction;DataType: direction 1 input,
+        ' 2 output, 0 other; type 0 Real, 1 Integer, 2 Boolean); <tag>.ref, the user's choice, stays.
+        Dim vars As New StringBuilder
+        For Each v As Match In Regex.Matches(Encoding.ASCII.GetString(b), "^\s*((?:\w+\s+)*?)(Real|Integer|Boolean)\s+([A-Za-z_]\w*)", RegexOptions.Multiline)
+            Dim dir As Integer = If(v.Groups(1).Value.Contains("input"), 1, If(v.Groups(1).Value.Contains("output"), 2, 0))
+            vars.Append(v.Groups(3).Value & ";" & dir & ";" & Array.IndexOf({"Real", "Integer", "Boolean"}, v.Groups(2).Value) & vbLf)
         Next
+        File.WriteAllText(Path.Combine(models, tag & ".var"), vars.ToString)
+        If Not File.Exists(Path.Combine(models, tag & ".ref")) Then File.WriteAllText(Path.Combine(models, tag & ".ref"), "")
         UdpServer.SendModelica(1, "Model " & m.Groups(1).Value & " compiled")
     End Sub
 
