@@ -283,14 +283,11 @@ Partial Friend Class frmMain
 
     Private Sub ForceRestart_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ForceRestartOfXC05ToolStripMenuItem.Click, RestartMicroControllerToolStripMenuItem.Click
         If New frmMCForce().ShowWindow("Force restart", "Restarting the MicroController ...", t, Me, 0) = 1 Then DRUnit()
-        ' Under Mono frmMCForce (hidden from its timer, then disposed) leaves this form disabled.
-        Me.Enabled = True
     End Sub
 
     Private Sub ForceRestartAndClear_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ForceRestartAndClearFilesystemToolStripMenuItem.Click, ClearFilesystemAndRestartToolStripMenuItem.Click
         If MsgBox(TextString(410), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
         If New frmMCForce().ShowWindow("Clear filesystem and restart", "Clearing the filesystem and restarting the MicroController ...", t, Me, 1) = 1 Then DRUnit()
-        Me.Enabled = True
     End Sub
 
     Private Sub UpdateFirmware_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UpdateFirmwareToolStripMenuItem1.Click, UpdateFirmwareToolStripMenuItem2.Click

@@ -22,7 +22,7 @@ Friend Class frmSearchControllers2
         mUnit = c
         mblnConnect = False
         ListView1.Items.Clear()
-        Me.ShowDialog(owner)
+        Compatibility.VB6.ShowForm(Me, 1, owner)
         mt = Nothing
         mUnit = Nothing
         Return mblnConnect
