@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 
 ''' <summary>
 ''' The TCP text session as frmMain runs it (TelnetConnection, modMain.DoConnect,
@@ -21,8 +19,8 @@ Public Class CommTests
     ' Run on the test's thread: the forms and timers made here tick in its modal dialogs.
     Private Sub Connect()
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "unit", "bin", "Debug", "net48", "unit.exe")
-        Dim port As Integer = FreePort()
-        UnitProcess = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} -udp {2} -mc {3} -root ""{4}"" -stdin", exe, port, FreePort(), FreePort(), Root)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardInput = True})
+        Dim port As Integer = ProgramFixture.FreePort()
+        UnitProcess = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} -udp {2} -mc {3} -root ""{4}"" -stdin", exe, port, ProgramFixture.FreePort(), ProgramFixture.FreePort(), Root)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardInput = True})
         UnitProcess.StandardOutput.ReadLine()
         InitErr()
         frmpr2 = New frmPr()
@@ -47,21 +45,6 @@ Public Class CommTests
         UnitProcess.WaitForExit()
         Directory.Delete(Root, True)
     End Sub
-
-    ' Below 32768: the client keeps the port in a Short (ssrvTCPClientText2.PortNr).
-    Private Shared ReadOnly Rnd As New Random
-    Private Shared Function FreePort() As Integer
-        Do
-            Dim port As Integer = Rnd.Next(20000, 32000)
-            Try
-                Dim l As New TcpListener(IPAddress.Loopback, port)
-                l.Start()
-                l.Stop()
-                Return port
-            Catch ex As SocketException
-            End Try
-        Loop
-    End Function
 
     ' Closes message boxes; after a minute it aborts the waits, so a broken path fails, not hangs.
     Private Sub Closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Closer.Tick
