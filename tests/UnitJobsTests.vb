@@ -237,6 +237,38 @@ Public Class UnitJobsTests
     End Function
 
     ' Data from index 1, an even count (the S-records the program writes are padded to one).
+    <Fact>
+    Public Sub ListPacCreatedReadBackAndDeletedFromItsMenu()
+        Using p As ProgramFixture = Started()
+            p.frm.mnuConnecttoUnit.PerformClick()
+            Dim n As TreeNode = p.frm.tv.Nodes.Find("da1", True).First
+            p.frm.tv_NodeClick(p.frm.tv, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+            ' New pac: a list (the editor's default) LST of 5 pacs.
+            p.Answers.Enqueue(Function(f)
+                                  Dim e As frmPacEditor = TryCast(f, frmPacEditor)
+                                  If e Is Nothing Then Return False
+                                  e.txt(0).Text = "LST"
+                                  e.txt(5).Text = "2"
+                                  e.txt(9).Text = "5"
+                                  e.cmdSave.PerformClick()
+                                  Return True
+                              End Function)
+            p.frm.cmenuEdit.Show(p.frm.lv, 5, 5)
+            p.frm.cmenuEditNew.PerformClick()
+            Assert.Equal("5", p.frm.lv.Items("L_LST").SubItems(3).Text)
+            p.frm.lv.Items("L_LST").Focused = True
+            p.frm.lv.Items("L_LST").Selected = True
+            p.Answers.Enqueue(ProgramFixture.ButtonAnswer("Yes"))
+            p.frm.cmenuEdit.Show(p.frm.lv, 5, 5)
+            p.frm.cmenueditdelete.PerformClick()
+            Assert.Equal(0, p.frm.lv.Items.Count)
+            ' The session is back at the unit prompt: the next command is answered.
+            Assert.Equal(0, ExecuteCommand(COMMAND_SPACE, CurrentUnit.t, p.frm))
+            Assert.Equal(0, p.Answers.Count)
+            Assert.Empty(p.MessageBoxes)
+        End Using
+    End Sub
+
     Private Shared Function Program(ByVal nr As Integer) As Byte()
         Return {0, 1, 2, 3, 250, 66, CByte(nr)}
     End Function

@@ -593,7 +593,7 @@ Friend Class Session
                                (r(10) = MediaNr(media) Or (r(10) <= 7 And MediaNr(media) = 0)))
     End Function
 
-    ' Pac level: "new" and "old" definitions and "config" (local size, use of ports 1 and 2).
+    ' Pac level: "new" and "old" definitions, "delete" and "config" (local size, use of ports 1 and 2).
     Private Sub PacCommand(ByVal cmd As String)
         Dim l As List(Of Byte()) = PacRecords()
         Dim config() As Byte = U.Files(1539).Take(80).ToArray
@@ -630,13 +630,20 @@ Friend Class Session
                                     For j As Integer = 0 To 3
                                         r(15 + j) = CByte(Val(a2(j)))
                                     Next
-                                    r(21) = CByte(CInt(Val(a2(4))) >> 8) : r(22) = CByte(CInt(Val(a2(4))) And 255)
+                                    r(20) = CByte(CInt(Val(a2(4))) >> 8) : r(21) = CByte(CInt(Val(a2(4))) And 255)
                                     StorePac(config, l, i, r)
                                 End Sub, "Reals per pac:", "Integers per pac:", "Logicals per pac:", "Texts per pac:", "Number of pacs:")
                         Else
                             StorePac(config, l, i, r)
                         End If
                     End Sub, q.ToArray)
+            Case "delete"
+                Ask(Sub(a)
+                        Dim i As Integer = FindPac(l, a(0), a(1))
+                        If i < 0 Then Fail(29) : Exit Sub
+                        l.RemoveAt(i)
+                        SavePacs(config, l)
+                    End Sub, "Name:", "Media:")
             Case Else
                 Fail(If(Array.IndexOf(UnitCommands, cmd) >= 0, 25, 10))
         End Select
