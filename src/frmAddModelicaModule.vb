@@ -98,7 +98,7 @@ Friend Class frmAddModelicaModule
 
         ' Blocks until a button hides the form. Any other close returns the empty string set
         ' above.
-        ShowDialog(owner)
+        Compatibility.VB6.ShowForm(Me, 1, owner)
 
         ' Keeps the form from holding the unit between calls.
         mUnit = Nothing

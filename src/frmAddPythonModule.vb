@@ -93,7 +93,7 @@ Public Class frmAddPythonModule
 
         ' Returns once a button hides the form. Closing it otherwise leaves the empty result set
         ' above.
-        ShowDialog(owner)
+        Compatibility.VB6.ShowForm(Me, 1, owner)
 
         Return mString
 

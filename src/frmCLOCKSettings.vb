@@ -22,7 +22,7 @@ Friend Class frmCLOCKSettings
 
         ' Blocks until Save or Cancel hides the form; ShowWindow then returns True only after the
         ' device command succeeded.
-        ShowDialog()
+        Compatibility.VB6.ShowForm(Me, 1)
 
         mSetup = Nothing
         mt = Nothing

@@ -25,7 +25,7 @@ Friend Class frmComm
 		
 		UpdateCombos()
 		UpdateTexts()
-		ShowDialog()
+		Compatibility.VB6.ShowForm(Me, 1)
 		
 		mSetup = Nothing
 		mt = Nothing

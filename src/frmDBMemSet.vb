@@ -18,7 +18,7 @@ Friend Class frmDBMemSet
 		mt = lt
 		mblnSaved = False
 		UpdateTexts()
-		Me.ShowDialog()
+		Compatibility.VB6.ShowForm(Me, 1)
 		mSetup = Nothing
 		mt = Nothing
 		ShowWindow = mblnSaved

@@ -263,6 +263,8 @@ Friend Class frmFirstDoc2
 
     Private Sub mnuShowLog_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuShowLog.Click
         frmLogTab.ShowWindow(Me)
+        ' The log window takes the log list while it is open; the Logging tab gets it back after.
+        AddHandler frmLogTab.FormClosed, Sub() modLog.lvLog = lv
     End Sub
 
     Private Sub wLogging_Click(ByVal sender As Object, ByVal e As EventArgs) Handles wLogging.Click

@@ -15,7 +15,7 @@ Partial Friend Class frmIOCardSet
 		On Error Resume Next
 		mblnSaved = False
 		Call UpdateTexts()
-		ShowDialog()
+		Compatibility.VB6.ShowForm(Me, 1)
 		mSetup = Nothing
 		mt = Nothing
 		ShowWindow = mblnSaved

@@ -27,7 +27,7 @@ Partial Friend Class frmMTCPQ
 		
 		UpdateValues()
 		
-		ShowDialog()
+		Compatibility.VB6.ShowForm(Me, 1)
 		
 		mt = Nothing
 		

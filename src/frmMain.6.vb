@@ -252,7 +252,7 @@ Partial Friend Class frmMain
         nArr = tv.Nodes.Find("na_G", True)
         If nArr.Length > 0 Then nArr(0).Nodes.Clear()
 
-        nArr = tv.Nodes.Find("na_L", True)
+        nArr = tv.Nodes.Find("na_B", True)
         If nArr.Length > 0 Then nArr(0).Nodes.Clear()
 
 

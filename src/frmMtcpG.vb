@@ -13,7 +13,7 @@ Friend Class frmMTCPG
 		mblnSaved = False
 		UpdateValues()
 		' This blocks until a button calls Hide; mblnSaved stays False on cancel.
-		ShowDialog()
+		Compatibility.VB6.ShowForm(Me, 1)
 		
 		mt = Nothing
         ShowWindow = mblnSaved

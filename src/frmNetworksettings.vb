@@ -31,7 +31,7 @@ Friend Class frmNetworksettings
 		UpdateTexts()
 		
 		'Show the dialogue
-		ShowDialog()
+		Compatibility.VB6.ShowForm(Me, 1)
 		
 		mSetup = Nothing
 		mt = Nothing

@@ -39,6 +39,7 @@ Friend Class frmSettings
         End If
 
         SaveSettings()
+        SaveLogMess()
 
         ' Falls back to 0 (description) when no option is checked.
         PacReferenceType = 0

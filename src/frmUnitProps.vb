@@ -15,7 +15,7 @@ Friend Class frmUnitProps
         txtDescription.Text = sDescription
         txtUnitNr.Text = CStr(lUnitNr)
 
-        Me.ShowDialog(owner)
+        Compatibility.VB6.ShowForm(Me, 1, owner)
         If mblnSaved Then
             sHost = Trim(txtHost.Text)
             lPort = CInt(txtPort.Text)

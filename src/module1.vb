@@ -1919,6 +1919,7 @@ Module module1
                 End If
 
             Case COMMAND_DOWNLOAD_BAREA
+                t.WaitTime = 7
                 Call t.SendCommandSync(COMMAND_DOWNLOAD_BAREA, "sload 1 " & BAREA_START & " " & BAREA_END & " " & SEND_DIRECT & vbCr & strd, 600, errnr, resp, retstr, owner, CStr(t.Unit) & " > ", True)
 
                 If errnr <> 0 Then

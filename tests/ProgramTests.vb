@@ -28,6 +28,35 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub SettingsKeptAcrossARestart()
+        ' Set, then cleared again, so later runs start with message logging off.
+        For Each Logging As Boolean In {True, False}
+            Using p As New ProgramFixture
+                p.StartProgram()
+                p.Answers.Enqueue(Function(f) f.GetType.Name = "frmStart" AndAlso Close(f))
+                p.ShowProgram()
+                p.Answers.Enqueue(Function(f)
+                                      Dim s As frmSettings = TryCast(f, frmSettings)
+                                      If s Is Nothing Then Return False
+                                      s.chkMessLog.Checked = Logging
+                                      s.chkOld.Checked = Logging
+                                      s.Command1.PerformClick()
+                                      Return True
+                                  End Function)
+                p.frm.mnuSettings.PerformClick()
+                Assert.True(p.frm.Enabled)
+            End Using
+            LOGMESSON = Not Logging
+            FSettings.EnableOldMode = If(Logging, 0, 1)
+            Using p As New ProgramFixture
+                p.StartProgram()
+                Assert.Equal(Logging, LOGMESSON)
+                Assert.Equal(If(Logging, 1, 0), FSettings.EnableOldMode)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub NewProjectSavedAndOpenedAgainKeepsItsProgramsAndTexts()
         Dim a As String = Path.Combine(Folder, "a.mcd")
         Using p As New ProgramFixture

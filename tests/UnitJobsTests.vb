@@ -236,7 +236,6 @@ Public Class UnitJobsTests
         Return p
     End Function
 
-    ' Data from index 1, an even count (the S-records the program writes are padded to one).
     <Fact>
     Public Sub ListPacCreatedReadBackAndDeletedFromItsMenu()
         Using p As ProgramFixture = Started()
@@ -269,6 +268,25 @@ Public Class UnitJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SetupsOpenedFromTheListLeaveTheMainWindowEnabled()
+        Using p As ProgramFixture = Started()
+            p.frm.mnuConnecttoUnit.PerformClick()
+            For Each k As String In {"gaSerial Ports", "haClocks"}
+                Dim n As TreeNode = p.frm.tv.Nodes.Find(k, True).First
+                p.frm.tv_NodeClick(p.frm.tv, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+                p.frm.lv.Items(0).Selected = True
+                p.frm.lv.Items(0).Focused = True
+                p.Answers.Enqueue(Function(f) f.Controls("cmdCancel") IsNot Nothing AndAlso Press(f.Controls("cmdCancel")))
+                GetType(frmMain).GetMethod("lv_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p.frm, {p.frm.lv, EventArgs.Empty})
+                Assert.Equal(0, p.Answers.Count)
+                Assert.True(p.frm.Enabled, k)
+            Next
+            Assert.Empty(p.MessageBoxes)
+        End Using
+    End Sub
+
+    ' Data from index 1, an even count (the S-records the program writes are padded to one).
     Private Shared Function Program(ByVal nr As Integer) As Byte()
         Return {0, 1, 2, 3, 250, 66, CByte(nr)}
     End Function
