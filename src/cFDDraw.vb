@@ -1288,7 +1288,7 @@ Friend Class cFDDraw
                 txtEdit.Visible = True
                 txtEdit.Focus()
             Case 3
-                n = md.GetModuleValue(r.wtype, r.DType, r.WireNr, r.lexpID)
+                n = md.GetModuleValue(r.wtype, r.DType, r.loutid, r.lexpID)
                 LastTextHeight = r.r.Bottom - r.r.Top
                 BackRec.Left_Renamed = BackRec.Left_Renamed + r.ParTextWidth
                 ScaleXY2(BackRec)

@@ -4,11 +4,12 @@ Imports System.Reflection
 
 Public Class EditorTests
 
-    ' Program 5 of an upload: block 1 (cycle) holding and_ as module 1 and sum as module 2.
-    Private Shared Function UploadedProgram() As String
+    ' Program 5 of an upload: block 1 (cycle) holding and_ (or Mod1) as module 1 and sum (or Mod2)
+    ' as module 2.
+    Private Shared Function UploadedProgram(Optional ByVal Mod1 As Integer = 16, Optional ByVal Mod2 As Integer = 23) As String
         Dim p As New cProgram
         p.nr = 5
-        For Each t As Integer() In {New Integer() {9, 1}, New Integer() {16, 1}, New Integer() {23, 2}}
+        For Each t As Integer() In {New Integer() {9, 1}, New Integer() {Mod1, 1}, New Integer() {Mod2, 2}}
             Dim m As New cModule
             m.ModType = t(0)
             GetModDef(m)
@@ -104,7 +105,7 @@ Public Class EditorTests
                                 FD_GetPageInfo(fDBuffer(0))
                                 ConvertBufferToStruct(pi, fDBuffer)
                                 For i As Integer = 0 To pi.NR - 1
-                                    onPage.Add(pi.Info(i).ModID)
+                                    If pi.Info(i).wtype = 4 Then onPage.Add(pi.Info(i).ModID)
                                 Next
                                 With pi.Info(pi.NR - 1).r
                                     FD_Click((.Left_Renamed + .Right_Renamed) \ 2, (.Top + .Bottom) \ 2, hit)
@@ -124,6 +125,50 @@ Public Class EditorTests
         Dim b1 As cModule = saved.Blocks("b11")
         Assert.Equal({16, 23, 28}, b1.Modules.Cast(Of cModule).Select(Function(m) m.ModType).ToArray())
         Assert.Equal(CByte(3), CType(b1.Modules("ma3"), cModule).ModID)
+    End Sub
+
+    <Fact>
+    Public Sub LineToolJoinsAnOutputToAnInputOfTheSameTypeAndSavingKeepsTheWire()
+        InitWprops()
+        ReadMod(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Mod.def"))
+        InitShowModVect()
+        InitFirstDOC()
+        colTexts = New Collection
+        CurrentUnit = New cUnit
+        ' scal (29) as module 1, sqrt (30) as module 2.
+        GlobalFileSave.SrecDump.str1 = UploadedProgram(29, 30)
+        CreateFiles(True)
+        SaveFIle("", True)
+        Dim oProg As cProgram = Nothing
+        Assert.Equal(0, DecodeProgramBackup(CurrentUnit, 5, oProg))
+
+        ' A new window: the default one, shown before, raises no Shown again.
+        Dim f As New frmFirstDoc2
+        AddHandler f.Shown, Sub()
+                                Dim fd As cFDDraw = GetType(frmFirstDoc2).GetField("_fd", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                                fd.GotoPage(5, 1, 1)
+                                Application.DoEvents()
+                                f.tbLine.PerformClick()
+                                Dim pi As typFDPageInfo
+                                pi.Initialize()
+                                FD_GetPageInfo(fDBuffer(0))
+                                ConvertBufferToStruct(pi, fDBuffer)
+                                Dim dx, dy As Integer
+                                GetDrawingSize(dx, dy)
+                                ' The user clicks the output of module 1, then the input of module 2.
+                                For Each p As FDClickRet In pi.Info.Take(pi.NR).Where(Function(x) (x.wtype = 2 And x.ModID = 1) Or (x.wtype = 1 And x.ModID = 2)).OrderByDescending(Function(x) x.wtype)
+                                    Cursor.Position = fd.pct.PointToScreen(New Drawing.Point((p.r.Left_Renamed + p.r.Right_Renamed) / 2 * fd.pct.ClientSize.Width / dx, (p.r.Top + p.r.Bottom) / 2 * fd.pct.ClientSize.Height / dy))
+                                    GetType(cFDDraw).GetMethod("pct_MouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(fd, {fd.pct, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                                Next
+                                f.tb_button_11.PerformClick()
+                                f.mnuAbort.PerformClick()
+                            End Sub
+        f.ShowWindow(oProg, Nothing, Nothing, True)
+
+        Dim saved As cProgram = Nothing
+        Assert.Equal(0, DecodeProgramBackup(CurrentUnit, 5, saved))
+        Dim w As cWire = CType(saved.Blocks("b11"), cModule).Modules("ma2").GetWireF(1, 1, 1, 0)
+        Assert.Equal({0, 1, 1, 1}, {w.FixType, w.BlID, w.ModuleID, w.Number})
     End Sub
 
 End Class
