@@ -401,6 +401,9 @@ Err_Renamed:
         If t.Connected = False Then
             gPNw.Nodes.Clear()
         End If
+        ' The project's backups are there online and offline.
+        If gPNw.Nodes.ContainsKey("a3" & CurrentUnit.Nr) = False Then gPNw.Nodes.Add("a3" & CurrentUnit.Nr, "Backup", "dbsaved", "dbsaved")
+        If gPNw.Nodes("a3" & CurrentUnit.Nr).Nodes.ContainsKey("d1" & CurrentUnit.Nr) = False Then gPNw.Nodes("a3" & CurrentUnit.Nr).Nodes.Add("d1" & CurrentUnit.Nr, "Programs", "aa", "aa")
         If t.Connected = False Then Exit Function
 
         Dim nodX As System.Windows.Forms.TreeNode

@@ -457,12 +457,14 @@ Module modMain
         'Create srec's for a file
         If FileNr = 0 Then
             For Each mFile In CurrentUnit.colFiles
+                mFile.SaveSrecords(True, False)
                 sOut += mFile.Srec_Renamed
             Next
             sOut += "END" & vbNewLine
         Else
             For Each mFile In CurrentUnit.colFiles
                 If mFile.FileNr = FileNr Then
+                    mFile.SaveSrecords(True, False)
                     sOut += mFile.Srec_Renamed
                     Exit For
                 End If
@@ -641,6 +643,7 @@ Module modMain
         ' is set separately on the next line.
         GlobalFileSave.Files.FileData(NewPnr) = tTempFileSave.Files.FileData(OldPNr)
         GlobalFileSave.Files.FileData(NewPnr).FileNr = NewNr
+        AddProjectFile(NewPnr)
         Dim TFDPageIdx As Integer
         For sti = 1 To tTempFileSave.Paging.Nr
             If tTempFileSave.Paging.Programs(sti).ID = SelNr Then
@@ -1811,6 +1814,23 @@ Module modMain
     ''' colTexts is cleared before the existence check, so a missing file leaves the project with no
     ''' texts.
     ''' </summary>
+    ''' <summary>
+    ''' The project's file entry i as a file of the unit (colFiles, key "R" & FileNr), as uploads and
+    ''' the editor keep them; one of that number already there is replaced.
+    ''' </summary>
+    Public Sub AddProjectFile(ByVal i As Integer)
+        Dim mFile As New cFile
+        With GlobalFileSave.Files.FileData(i)
+            mFile.FileNr = .FileNr
+            mFile.FirstBackup = .FirstBackup
+            mFile.LastChanged = .LastChanged
+            mFile.LastUpdated = .LastUpdated
+            mFile.SetBytes(.b)
+        End With
+        If CurrentUnit.colFiles.Contains("R" & mFile.FileNr) Then CurrentUnit.colFiles.Remove("R" & mFile.FileNr)
+        CurrentUnit.colFiles.Add(mFile, "R" & mFile.FileNr)
+    End Sub
+
     Public Sub OpenFile(ByVal FileName As String)
         'This subroutine opens stored parameters from .fil-file
         On Error Resume Next
@@ -1833,6 +1853,9 @@ Module modMain
             mText.RefName = GlobalFileSave.Texts.Text(nr).Key
             mText.Text = GlobalFileSave.Texts.Text(nr).Text
             colTexts.Add(mText, mText.RefName, ,)
+        Next
+        For nr = 1 To GlobalFileSave.Files.Nr
+            AddProjectFile(nr)
         Next
 
         GlobalFileSave.LastPath = FileName

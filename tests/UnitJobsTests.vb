@@ -124,6 +124,38 @@ Public Class UnitJobsTests
     End Sub
 
     <Fact>
+    Public Sub ProjectSavedOpenedListedOfflineAndDownloadedToAClearedUnit()
+        Dim a As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".mcd")
+        Using p As ProgramFixture = Started()
+            For Each nr As Integer In {5, 7}
+                Dim f As New cFile With {.FileNr = nr}
+                f.SetBytes(Program(nr))
+                CurrentUnit.colFiles.Add(f, "R" & nr)
+            Next
+            ' Kept in the project as the editor's save keeps them.
+            SaveFIle("", True)
+            p.Answers.Enqueue(ProgramFixture.FileAnswer(a))
+            p.frm.mnuSaveProj.PerformClick()
+            p.frm.mnuNewProj.PerformClick()
+            p.Answers.Enqueue(ProgramFixture.FileAnswer(a))
+            p.frm.mnuOpenProj.PerformClick()
+            ' Offline, the project's programs are listed under its backup node.
+            Dim n As TreeNode = p.frm.tv.Nodes.Find("d11", True).First
+            p.frm.tv_NodeClick(p.frm.tv, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+            Assert.Equal({"de5", "de7"}, p.frm.lv.Items.Cast(Of ListViewItem).Select(Function(i) i.Name))
+
+            p.frm.mnuConnecttoUnit.PerformClick()
+            p.Answers.Enqueue(ProgramFixture.ButtonAnswer("Yes"))
+            p.frm.mnuDownloadtounit.PerformClick()
+            ShowPrograms(p)
+            Assert.Equal({"pa5", "pa7"}, p.frm.lv.Items.Cast(Of ListViewItem).Select(Function(i) i.Name))
+            Assert.Equal(0, p.Answers.Count)
+            Assert.Empty(p.MessageBoxes)
+        End Using
+        File.Delete(a)
+    End Sub
+
+    <Fact>
     Public Sub BAreaLoadedFromTheProjectAndDumpedBack()
         Using p As ProgramFixture = Connected({})
             ' The project holds the B area of a unit: one pac TANK whose 12 bytes follow the table.
@@ -229,7 +261,6 @@ Public Class UnitJobsTests
         For Each nr As Integer In Programs
             Dim f As New cFile With {.FileNr = nr}
             f.SetBytes(Program(nr))
-            f.SaveSrecords(True, False)
             CurrentUnit.colFiles.Add(f, "R" & nr)
         Next
         p.frm.mnuConnecttoUnit.PerformClick()
