@@ -306,6 +306,7 @@ Friend Class frmFirstDoc2
         If ModID <> 0 Then m = m.Modules("ma" & ModID)
         m.SetValueWire(wtype, WireNr, strText)
         HasChanges = True
+        UpdateDrawing()
     End Sub
 
     ''' <summary>
