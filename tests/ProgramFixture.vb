@@ -179,6 +179,11 @@ Friend Class ProgramFixture
         ' Closing asks to save an open project: the user answers No.
         Answers.Clear()
         Answers.Enqueue(ButtonAnswer("No"))
+        ' The program's dialogs go before it: Mono's finalizer fails on a dialog whose owner is disposed.
+        For Each fi As Reflection.FieldInfo In GetType(FirstGraph.My.MyProject.MyForms).GetFields()
+            Dim f As Form = TryCast(fi.GetValue(FirstGraph.My.MyProject.Forms), Form)
+            If f IsNot Nothing AndAlso f IsNot frm Then f.Dispose()
+        Next
         If frm IsNot Nothing AndAlso Not frm.IsDisposed Then frm.Close()
         Closer.Enabled = False
         ONLINE = False
