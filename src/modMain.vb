@@ -1811,10 +1811,6 @@ Module modMain
 
 
     ''' <summary>
-    ''' colTexts is cleared before the existence check, so a missing file leaves the project with no
-    ''' texts.
-    ''' </summary>
-    ''' <summary>
     ''' The project's file entry i as a file of the unit (colFiles, key "R" & FileNr), as uploads and
     ''' the editor keep them; one of that number already there is replaced.
     ''' </summary>
@@ -1831,6 +1827,10 @@ Module modMain
         CurrentUnit.colFiles.Add(mFile, "R" & mFile.FileNr)
     End Sub
 
+    ''' <summary>
+    ''' colTexts is cleared before the existence check, so a missing file leaves the project with no
+    ''' texts.
+    ''' </summary>
     Public Sub OpenFile(ByVal FileName As String)
         'This subroutine opens stored parameters from .fil-file
         On Error Resume Next
