@@ -32,6 +32,19 @@ Public Class EditorTests
         Return s & "END" & vbCrLf
     End Function
 
+    ' A new project on a new unit that keeps UploadedProgram as SrecUpload does.
+    Private Shared Sub ProjectWithUpload(Optional ByVal Mod1 As Integer = 16, Optional ByVal Mod2 As Integer = 23)
+        InitWprops()
+        ReadMod(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Mod.def"))
+        InitShowModVect()
+        InitFirstDOC()
+        colTexts = New Collection
+        CurrentUnit = New cUnit
+        GlobalFileSave.SrecDump.str1 = UploadedProgram(Mod1, Mod2)
+        CreateFiles(True)
+        SaveFIle("", True)
+    End Sub
+
     <Fact>
     Public Sub FirstDocFileGivesTheProgramFileTextsAndPaging()
         InitWprops()
@@ -63,16 +76,8 @@ Public Class EditorTests
 
     <Fact>
     Public Sub EditorShowsTheBackupsModulesAddsOneAndSavesIt()
-        InitWprops()
-        ReadMod(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Mod.def"))
-        InitShowModVect()
-        InitFirstDOC()
-        colTexts = New Collection
-        CurrentUnit = New cUnit
-        ' The project keeps the upload as SrecUpload does; the list's backup row opens it.
-        GlobalFileSave.SrecDump.str1 = UploadedProgram()
-        CreateFiles(True)
-        SaveFIle("", True)
+        ' The list's backup row opens it.
+        ProjectWithUpload()
         Dim oProg As cProgram = Nothing
         Assert.Equal(0, DecodeProgramBackup(CurrentUnit, 5, oProg))
 
@@ -129,16 +134,8 @@ Public Class EditorTests
 
     <Fact>
     Public Sub LineToolJoinsAnOutputToAnInputOfTheSameTypeAndSavingKeepsTheWire()
-        InitWprops()
-        ReadMod(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Mod.def"))
-        InitShowModVect()
-        InitFirstDOC()
-        colTexts = New Collection
-        CurrentUnit = New cUnit
         ' scal (29) as module 1, sqrt (30) as module 2.
-        GlobalFileSave.SrecDump.str1 = UploadedProgram(29, 30)
-        CreateFiles(True)
-        SaveFIle("", True)
+        ProjectWithUpload(29, 30)
         Dim oProg As cProgram = Nothing
         Assert.Equal(0, DecodeProgramBackup(CurrentUnit, 5, oProg))
 

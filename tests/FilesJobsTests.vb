@@ -25,12 +25,6 @@ Public Class FilesJobsTests
         Assert.True(ONLINE)
     End Sub
 
-    ' A click on the tree node with key Key.
-    Private Sub ClickNode(ByVal Key As String)
-        Dim nd As TreeNode = p.frm.tv.Nodes.Find(Key, True)(0)
-        p.frm.tv_NodeClick(p.frm.tv, New TreeNodeMouseClickEventArgs(nd, MouseButtons.Left, 1, 0, 0))
-    End Sub
-
     ' The list's rows: text and first column.
     Private Function Rows() As String()
         Return p.frm.lv.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & If(i.SubItems.Count > 1, "|" & i.SubItems(1).Text, "")).ToArray
@@ -90,7 +84,7 @@ Public Class FilesJobsTests
     Public Sub UserFileUploadedListedDownloadedUnchangedAndDeleted()
         Connect()
         p.StartFtp()
-        ClickNode("dh1")
+        p.ClickNode("dh1")
         Dim data(299) As Byte
         For i As Integer = 0 To data.Length - 1
             data(i) = CByte(i Mod 256)
@@ -122,7 +116,7 @@ Public Class FilesJobsTests
         Connect()
         p.StartFtp()
         File.WriteAllText(Path.Combine(p.FtpRoot, "files", "old.txt"), "x")
-        ClickNode("dh1")
+        p.ClickNode("dh1")
         Assert.Equal({"old.txt"}, Rows())
         ' The file leaves the unit after it was listed.
         File.Delete(Path.Combine(p.FtpRoot, "files", "old.txt"))
@@ -138,7 +132,7 @@ Public Class FilesJobsTests
     <Fact>
     Public Sub PythonScriptCreatedEditedListedAndDeletedFolderMadeAndErrorsShown()
         Connect()
-        ClickNode("dg1")
+        p.ClickNode("dg1")
         Assert.Empty(Rows())
 
         ' New script: name, then the editor; closing it with changes asks to save.
@@ -199,7 +193,7 @@ Public Class FilesJobsTests
         Connect()
         Dim mo As String = Path.Combine(Folder, "tank.mo")
         File.WriteAllText(mo, "model Tank" & vbLf & "  input Real inflow;" & vbLf & "  output Real level;" & vbLf & "  parameter Integer n = 2;" & vbLf & "equation" & vbLf & "  der(level) = inflow;" & vbLf & "end Tank;" & vbLf)
-        ClickNode("a81")
+        p.ClickNode("a81")
         Assert.Empty(Rows())
 
         ' The model dialog: names, the file from the file dialog, confirm; then the compile console.
@@ -227,7 +221,7 @@ Public Class FilesJobsTests
         Assert.True(p.frm.Enabled)
 
         ' Variables: the model's node, then the menu; inflow becomes an input.
-        ClickNode("a9tank1")
+        p.ClickNode("a9tank1")
         Assert.Empty(Rows())
         Dim vars As String() = Nothing
         p.Answers.Enqueue(Function(f)
@@ -243,7 +237,7 @@ Public Class FilesJobsTests
         Assert.Equal({"inflow|Input"}, Rows())
 
         p.Answers.Enqueue(ProgramFixture.ButtonAnswer("Yes"))
-        ClickNode("a81")
+        p.ClickNode("a81")
         RowMenu("tank1", p.frm.cMenuModelicaDeleteModel)
         Assert.Empty(Rows())
         Assert.False(File.Exists(UnitFile("/home/pi/projects/modelica/models/tank1.mo")))

@@ -56,6 +56,12 @@ Friend Class ProgramFixture
         frm = FirstGraph.My.MyProject.Forms.frmMain
     End Sub
 
+    ''' <summary>A click on the tree node with key Key.</summary>
+    Public Sub ClickNode(ByVal Key As String)
+        Dim nd As TreeNode = frm.tv.Nodes.Find(Key, True)(0)
+        frm.tv_NodeClick(frm.tv, New TreeNodeMouseClickEventArgs(nd, MouseButtons.Left, 1, 0, 0))
+    End Sub
+
     ''' <summary>Shows frmMain (Load, Shown) and lets its events run.</summary>
     Public Sub ShowProgram()
         frm.Show()

@@ -60,10 +60,7 @@ Public Class ProgramTests
     Public Sub NewProjectSavedAndOpenedAgainKeepsItsProgramsAndTexts()
         Dim a As String = Path.Combine(Folder, "a.mcd")
         Using p As New ProgramFixture
-            p.StartProgram()
-            p.Answers.Enqueue(Function(f) TypeOf f Is frmStart AndAlso Press(CType(f, frmStart).Command1))
-            p.ShowProgram()
-            AddProgram(5, "Pump control")
+            NewProjectWithProgram5(p)
             p.Answers.Enqueue(ProgramFixture.FileAnswer(a))
             p.frm.mnuSaveProj.PerformClick()
             p.frm.mnuNewProj.PerformClick()
@@ -88,10 +85,7 @@ Public Class ProgramTests
     Public Sub SaveAsPutsTheNewNameFirstAndAGoneRecentProjectIsRefused()
         Dim a As String = Path.Combine(Folder, "a.mcd"), b As String = Path.Combine(Folder, "b.mcd")
         Using p As New ProgramFixture
-            p.StartProgram()
-            p.Answers.Enqueue(Function(f) TypeOf f Is frmStart AndAlso Press(CType(f, frmStart).Command1))
-            p.ShowProgram()
-            AddProgram(5, "Pump control")
+            NewProjectWithProgram5(p)
             p.Answers.Enqueue(ProgramFixture.FileAnswer(a))
             p.frm.mnuSaveAs.PerformClick()
             p.Answers.Enqueue(ProgramFixture.FileAnswer(b))
@@ -159,10 +153,7 @@ Public Class ProgramTests
     Public Sub ProgramIncludedFromAnotherProject()
         Dim other As String = Path.Combine(Folder, "other.mcd")
         Using p As New ProgramFixture
-            p.StartProgram()
-            p.Answers.Enqueue(Function(f) TypeOf f Is frmStart AndAlso Press(CType(f, frmStart).Command1))
-            p.ShowProgram()
-            AddProgram(5, "Pump control")
+            NewProjectWithProgram5(p)
             p.Answers.Enqueue(ProgramFixture.FileAnswer(other))
             p.frm.mnuSaveAs.PerformClick()
             p.frm.mnuNewProj.PerformClick()
@@ -234,6 +225,14 @@ Public Class ProgramTests
             Assert.Equal({"Program 005|Pump control"}, Listed(p.frm.lv))
             Assert.Empty(p.MessageBoxes)
         End Using
+    End Sub
+
+    ' The program started with a new project from the start dialog, holding program 5.
+    Private Shared Sub NewProjectWithProgram5(ByVal p As ProgramFixture)
+        p.StartProgram()
+        p.Answers.Enqueue(Function(f) TypeOf f Is frmStart AndAlso Press(CType(f, frmStart).Command1))
+        p.ShowProgram()
+        AddProgram(5, "Pump control")
     End Sub
 
     ' A program and its description as the function-diagram editor leaves them in the project.

@@ -72,7 +72,7 @@ Public Class UnitJobsTests
         Using p As ProgramFixture = Connected({5})
             p.Answers.Enqueue(ProgramFixture.ButtonAnswer("Yes"))
             p.frm.mnuDownloadtounit.PerformClick()
-            ShowPrograms(p)
+            p.ClickNode("aa1")
             ProgramCommand(p, p.frm.mnuPLoad, "STOPPED")
             ProgramCommand(p, p.frm.cmenuPStart, "RUNNING")
             ProgramCommand(p, p.frm.mnuPStop, "STOPPED")
@@ -80,7 +80,6 @@ Public Class UnitJobsTests
 
             ' The edited program goes down again on its own (tmrLoadProg).
             CType(CurrentUnit.colFiles("R5"), cFile).SetBytes({0, 9, 8})
-            CType(CurrentUnit.colFiles("R5"), cFile).SaveSrecords(True, False)
             Focus(p, 5)
             OpenMenu(p, p.frm.mnuPDOWN)
             p.frm.mnuPDOWN.PerformClick()
@@ -111,12 +110,12 @@ Public Class UnitJobsTests
             p.frm.mnuClear.PerformClick()
             Assert.False(CurrentUnit.t.Connected)
             p.frm.mnuConnecttoUnit.PerformClick()
-            ShowPrograms(p)
+            p.ClickNode("aa1")
             Assert.Equal(0, p.frm.lv.Items.Count)
             p.Answers.Enqueue(ProgramFixture.ButtonAnswer("Yes"))
             p.frm.mnub2.PerformClick()
             Assert.True(CurrentUnit.t.Initated)
-            ShowPrograms(p)
+            p.ClickNode("aa1")
             Assert.Equal({"pa5", "pa7"}, p.frm.lv.Items.Cast(Of ListViewItem).Select(Function(i) i.Name))
             Assert.Equal(0, p.Answers.Count)
             Assert.Empty(p.MessageBoxes)
@@ -127,11 +126,7 @@ Public Class UnitJobsTests
     Public Sub ProjectSavedOpenedListedOfflineAndDownloadedToAClearedUnit()
         Dim a As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".mcd")
         Using p As ProgramFixture = Started()
-            For Each nr As Integer In {5, 7}
-                Dim f As New cFile With {.FileNr = nr}
-                f.SetBytes(Program(nr))
-                CurrentUnit.colFiles.Add(f, "R" & nr)
-            Next
+            AddPrograms({5, 7})
             ' Kept in the project as the editor's save keeps them.
             SaveFIle("", True)
             p.Answers.Enqueue(ProgramFixture.FileAnswer(a))
@@ -140,14 +135,13 @@ Public Class UnitJobsTests
             p.Answers.Enqueue(ProgramFixture.FileAnswer(a))
             p.frm.mnuOpenProj.PerformClick()
             ' Offline, the project's programs are listed under its backup node.
-            Dim n As TreeNode = p.frm.tv.Nodes.Find("d11", True).First
-            p.frm.tv_NodeClick(p.frm.tv, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+            p.ClickNode("d11")
             Assert.Equal({"de5", "de7"}, p.frm.lv.Items.Cast(Of ListViewItem).Select(Function(i) i.Name))
 
             p.frm.mnuConnecttoUnit.PerformClick()
             p.Answers.Enqueue(ProgramFixture.ButtonAnswer("Yes"))
             p.frm.mnuDownloadtounit.PerformClick()
-            ShowPrograms(p)
+            p.ClickNode("aa1")
             Assert.Equal({"pa5", "pa7"}, p.frm.lv.Items.Cast(Of ListViewItem).Select(Function(i) i.Name))
             Assert.Equal(0, p.Answers.Count)
             Assert.Empty(p.MessageBoxes)
@@ -258,21 +252,24 @@ Public Class UnitJobsTests
     ' Connected to the stand-in with a project holding these programs, as the editor leaves them.
     Private Shared Function Connected(ByVal Programs() As Integer) As ProgramFixture
         Dim p As ProgramFixture = Started()
+        AddPrograms(Programs)
+        p.frm.mnuConnecttoUnit.PerformClick()
+        Return p
+    End Function
+
+    Private Shared Sub AddPrograms(ByVal Programs() As Integer)
         For Each nr As Integer In Programs
             Dim f As New cFile With {.FileNr = nr}
             f.SetBytes(Program(nr))
             CurrentUnit.colFiles.Add(f, "R" & nr)
         Next
-        p.frm.mnuConnecttoUnit.PerformClick()
-        Return p
-    End Function
+    End Sub
 
     <Fact>
     Public Sub ListPacCreatedReadBackAndDeletedFromItsMenu()
         Using p As ProgramFixture = Started()
             p.frm.mnuConnecttoUnit.PerformClick()
-            Dim n As TreeNode = p.frm.tv.Nodes.Find("da1", True).First
-            p.frm.tv_NodeClick(p.frm.tv, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+            p.ClickNode("da1")
             ' New pac: a list (the editor's default) LST of 5 pacs.
             p.Answers.Enqueue(Function(f)
                                   Dim e As frmPacEditor = TryCast(f, frmPacEditor)
@@ -304,8 +301,7 @@ Public Class UnitJobsTests
         Using p As ProgramFixture = Started()
             p.frm.mnuConnecttoUnit.PerformClick()
             For Each k As String In {"gaSerial Ports", "haClocks"}
-                Dim n As TreeNode = p.frm.tv.Nodes.Find(k, True).First
-                p.frm.tv_NodeClick(p.frm.tv, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
+                p.ClickNode(k)
                 p.frm.lv.Items(0).Selected = True
                 p.frm.lv.Items(0).Focused = True
                 p.Answers.Enqueue(Function(f) f.Controls("cmdCancel") IsNot Nothing AndAlso Press(f.Controls("cmdCancel")))
@@ -321,12 +317,6 @@ Public Class UnitJobsTests
     Private Shared Function Program(ByVal nr As Integer) As Byte()
         Return {0, 1, 2, 3, 250, 66, CByte(nr)}
     End Function
-
-    ' The user opens the Programs node of the tree.
-    Private Shared Sub ShowPrograms(ByVal p As ProgramFixture)
-        Dim n As TreeNode = p.frm.tv.Nodes.Find("aa1", True).First
-        p.frm.tv_NodeClick(p.frm.tv, New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0))
-    End Sub
 
     Private Shared Sub OpenMenu(ByVal p As ProgramFixture, ByVal m As ToolStripMenuItem)
         If m.Owner Is p.frm.cmenuEditPrograms Then p.frm.cmenuEditPrograms.Show(p.frm.lv, 5, 5) Else p.frm.mnuEdit.PerformClick()
