@@ -283,6 +283,10 @@ Public Class UnitJobsTests
             p.frm.cmenuEdit.Show(p.frm.lv, 5, 5)
             p.frm.cmenuEditNew.PerformClick()
             Assert.Equal("5", p.frm.lv.Items("L_LST").SubItems(3).Text)
+            ' Its 5 pacs of 2 reals take 40 bytes of the local database memory.
+            p.ClickNode("sa")
+            Assert.Equal(40.0F, MCMEM.LocalComm.Used)
+            p.ClickNode("da1")
             p.frm.lv.Items("L_LST").Focused = True
             p.frm.lv.Items("L_LST").Selected = True
             p.Answers.Enqueue(ProgramFixture.ButtonAnswer("Yes"))

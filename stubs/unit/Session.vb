@@ -534,7 +534,7 @@ Friend Class Session
         Dim pacs As List(Of Byte()) = PacRecords()
         For Each r As Byte() In pacs
             Dim m As Byte = If(r(10) <= 7, CByte(0), r(10))
-            If mem.ContainsKey(m) Then mem(m) += 4 * r(11) + 2 * r(12) + r(13) + r(14) + (r(21) * 256 + r(22)) * (4 * r(15) + 2 * r(16) + r(17) + r(18))
+            If mem.ContainsKey(m) Then mem(m) += 4 * r(11) + 2 * r(12) + r(13) + r(14) + (r(20) * 256 + r(21)) * (4 * r(15) + 2 * r(16) + r(17) + r(18))
         Next
         Dim local As Integer = UnitState.GetInt(U.Files(1539), 0)
         Say("Global communication memory: " & mem(0) & " bytes out of 65536")
