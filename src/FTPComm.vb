@@ -190,6 +190,10 @@ Friend Class FTPComm
                             Dim prog As Integer = 0
                             readCount = Source.Read(buffer, 0, buffer.Length)
                             Do While readCount > 0
+                                If BackgroundWorker1.CancellationPending Then
+                                    e.Cancel = True
+                                    Exit Do
+                                End If
                                 dest.Write(buffer, 0, readCount)
                                 totCount += readCount
                                 ' The 100.0 makes this Double arithmetic, so totCount * 100 cannot
@@ -230,6 +234,10 @@ Friend Class FTPComm
                             Dim buffer(1024 * 1024 - 1) As Byte
                             Dim readCount As Integer = source.Read(buffer, 0, buffer.Length)
                             Do While readCount > 0
+                                If BackgroundWorker1.CancellationPending Then
+                                    e.Cancel = True
+                                    Exit Do
+                                End If
                                 ' Position is read before the write, so it counts only earlier
                                 ' chunks. A 3 MiB file reports 0, 33 and 67, never 100.
                                 prog = CInt((dest.Position * 100.0) / tot)
@@ -295,7 +303,7 @@ Friend Class FTPComm
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         errtext = ""
-        If Not e.Result Is Nothing Then
+        If Not e.Cancelled AndAlso Not e.Result Is Nothing Then
             errtext = e.Result
         End If
         If e.Cancelled Then
