@@ -12,8 +12,8 @@ Module Module2
         On Error GoTo err
 
         Dim request As System.Net.FtpWebRequest = _
-            DirectCast(System.Net.WebRequest.Create("ftp://192.168.2.4/" & _
-            "Projects/MEm.mc"), System.Net.FtpWebRequest)
+            DirectCast(System.Net.WebRequest.Create("ftp://" & ip & "/" & _
+            sFile), System.Net.FtpWebRequest)
 
 
         request.Method = System.Net.WebRequestMethods.Ftp.DownloadFile
@@ -37,6 +37,8 @@ Module Module2
         Exit Sub
 err:
         MsgBox(Err.Description)
+        If reader IsNot Nothing Then reader.Close()
+        If response IsNot Nothing Then response.Close()
 
     End Sub
 
