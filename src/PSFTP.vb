@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Text.RegularExpressions
+Imports System.Threading.Tasks
 
 Public Class PSFTP
     Private _Host As String
@@ -44,7 +45,7 @@ Public Class PSFTP
         Dim c(Remote.Length - 1) As String
 
         For i As Long = 0 To Remote.Length - 1
-            c(i) = "get " & Remote(i) & " " & Local(i)
+            c(i) = "get """ & Remote(i) & """ """ & Local(i) & """"
         Next
 
         Call GenerateBatchFile(c)
@@ -55,7 +56,7 @@ Public Class PSFTP
         Dim c(Remote.Length - 1) As String
 
         For i = 0 To Remote.Length - 1
-            c(i) = "put " & Remote(i) & " " & Local(i)
+            c(i) = "put """ & Local(i) & """ """ & Remote(i) & """"
         Next
 
         Call GenerateBatchFile(c)
@@ -114,13 +115,13 @@ Public Class PSFTP
             proc.Start()
             Dim standard_output As StreamReader = proc.StandardOutput
             Dim standard_error As StreamReader = proc.StandardError
+            Dim standard_error_task As Task(Of String) = standard_error.ReadToEndAsync()
             Dim standard_input As StreamWriter = proc.StandardInput
 
             Do Until standard_output.EndOfStream
 
                 Try
-                    Outputs += standard_output.ReadLine
-                    Outputs += standard_error.ReadLine
+                    Outputs += standard_output.ReadLine & Environment.NewLine
 
 
                 Catch ex As Exception
@@ -129,12 +130,14 @@ Public Class PSFTP
 
             Loop
 
+            Outputs += standard_error_task.Result
             standard_output.Close()
             standard_error.Close()
             standard_input.Close()
             proc.WaitForExit()
 
             psi = Nothing
+            proc.Dispose()
             proc = Nothing
         Catch ex As Exception
             ErrMessages += ex.ToString
