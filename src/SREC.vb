@@ -413,6 +413,7 @@ Module SREC
                 Next
                 LTYPE = SRTYPEDATA
             Case "S5"
+                LTYPE = SRTYPENOTHING
             Case "S7"
                 Address = HexToDec(Mid(str1, 5, 8))
                 ' End records leave a one-byte b, so UBound(b) stays valid for callers.
@@ -423,10 +424,11 @@ Module SREC
                 LTYPE = SRTYPEEND
                 ReDim b(0)
             Case "S9"
-                Address = HexToDec(Mid(str1, 5, 6))
+                Address = HexToDec(Mid(str1, 5, 4))
                 LTYPE = SRTYPEEND
                 ReDim b(0)
             Case Else
+                LTYPE = SRTYPENOTHING
                 DecodeSrec = 100
         End Select
         'to be covered
@@ -475,6 +477,7 @@ Module SREC
         Do While Not (EOF(nFILENR)) And OutTime
             strline = LineInput(nFILENR)
             RetVal = DecodeSrec(strline, byteVect, Address, Counter, LTYPE)
+            If RetVal <> 0 Then LTYPE = SRTYPENOTHING
             Select Case LTYPE
 
                 Case SRTYPEHEAD
@@ -630,7 +633,6 @@ Module SREC
         Loop
         ExportVect = oFile.ByteVect
         FileClose(nFILENR)
-        System.IO.File.WriteAllBytes("c:\VM Shared\web", ExportVect)
     End Function
     ''' <summary>
     ''' Returns the 1-based line number of the first line DecodeSrec rejects, or 0 when every line
