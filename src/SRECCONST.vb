@@ -819,6 +819,7 @@ Module SRECCONST
                     Counter = Counter + 1
 
                 Case Else
+                    Counter = Counter + 1
             End Select
         Loop
 
@@ -833,7 +834,7 @@ L0:
     Public Function GetText(ByRef b() As Byte, ByVal pos As Integer) As String
         On Error Resume Next
         GetText = ""
-        Do While b(pos) <> 0
+        Do While pos <= UBound(b) AndAlso b(pos) <> 0
             GetText = GetText & Chr(b(pos))
             pos = pos + 1
         Loop
@@ -844,7 +845,7 @@ L0:
     ''' </summary>
     Public Function GetTextLen(ByRef b() As Byte, ByVal pos As Integer) As Integer
         On Error Resume Next
-        Do While b(pos) <> 0
+        Do While pos <= UBound(b) AndAlso b(pos) <> 0
             GetTextLen = GetTextLen + 1
             pos = pos + 1
         Loop
