@@ -122,6 +122,7 @@ Public Class TClient
                 ' caught below and the result gets ErrID 10002.
                 Do While cont
                     numberOfBytesRead = nwStream.Read(readBuffer, 0, readBuffer.Length)
+                    If numberOfBytesRead = 0 Then Throw New IOException("Connection closed by remote host.")
                     ' Data is decoded as ASCII, so bytes above 127 become '?'.
                     sb.Append(System.Text.Encoding.ASCII.GetString(readBuffer, 0, numberOfBytesRead))
                     If nwStream.DataAvailable Then
@@ -214,7 +215,7 @@ Public Class TClient
                 End If
 
                 If Len(str3) > 0 Then
-                    If Mid(str3, Len(str3), 1) = WSIGN Then
+                    If Mid(str3, Len(str3), 1) = WSIGN Or (WaitForString = "Password:" And Mid(str3, Len(str3), 1) = ":") Then
                         If WaitEnabled Then Reset_Renamed = True
                         ret = 0
                         ' The returned reply is the whole buffer, including the prompt.
@@ -295,6 +296,7 @@ Public Class TClient
         Dim args As New ArgumentTypeConnect
 
         'Connect synchron
+        If client IsNot Nothing Then mclient = client
         If mclient.Connected Then Return ""
         args.Client = mclient
         args.Host = host
@@ -333,7 +335,16 @@ Public Class TClient
         Dim s As String = ""
         Try
             'This code has to be done in a thread.
-            currentClient.Connect(argument.Host, argument.port)
+            If argument.TimeOUt > 0 Then
+                Dim ar As IAsyncResult = currentClient.BeginConnect(argument.Host, argument.port, Nothing, Nothing)
+                If Not ar.AsyncWaitHandle.WaitOne(argument.TimeOUt) Then
+                    currentClient.Close()
+                    Throw New TimeoutException("Connection timed out.")
+                End If
+                currentClient.EndConnect(ar)
+            Else
+                currentClient.Connect(argument.Host, argument.port)
+            End If
         Catch ex As Exception
             s = ex.Message
         End Try
