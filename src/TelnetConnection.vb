@@ -209,6 +209,8 @@ Friend Class TelnetConnection
                 mCommandTimeOut = mCommandTimeOut - 1
                 If mCommandTimeOut < 1 Then
                     RaiseEvent LastCommandRet(LastCommand, 10001, "")
+                    DataString.Clear()
+                    If WaitEnabled = True Then Reset_Renamed = True
                     State = STATE_IDLE
                     If frmpr2.Visible Then frmpr2.Close()
                 End If
