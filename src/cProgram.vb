@@ -168,7 +168,7 @@ Friend Class cProgram
 
         On Error Resume Next
 
-        Dim l As Byte
+        Dim l As Integer
         Dim m As cModule
         l = 1
         Do
