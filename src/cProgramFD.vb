@@ -148,6 +148,8 @@ Class cProgramFD 'the description of a Program in the FD
                 fdmod = op.Objs("ma" & o.ModID)
                 op.Objs.Remove("ma" & o.ModID)
                 fdpage.Objs.Add(fdmod, "ma" & o.ModID) 'move to moved page
+                o.Page = Nothing
+                o.Page = fdpage
             End If
         Next
 
