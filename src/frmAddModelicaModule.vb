@@ -47,6 +47,7 @@ Friend Class frmAddModelicaModule
         Dim j As Integer
         Dim c As System.Windows.Forms.ColumnHeader
         Dim lvi As System.Windows.Forms.ListViewItem
+        Dim g As System.Drawing.Graphics = f.CreateGraphics
 
         ' Widths are indexed from 1, so slot 0 stays unused.
         ReDim Preserve maxw(lv.Columns.Count)
@@ -54,7 +55,7 @@ Friend Class frmAddModelicaModule
         'throought header
         i = 1
         For Each c In lv.Columns
-            j = f.CreateGraphics.MeasureString(c.Text, f.Font).Width
+            j = g.MeasureString(c.Text, f.Font).Width
             If j > (maxw(i)) Then maxw(i) = j
             i = i + 1
         Next
@@ -64,14 +65,14 @@ Friend Class frmAddModelicaModule
         For Each lvi In lv.Items
 
             'firts column
-            j = f.CreateGraphics.MeasureString(lvi.Text, f.Font).Width
+            j = g.MeasureString(lvi.Text, f.Font).Width
             If j > (maxw(1)) Then maxw(1) = j
 
 
             'subitems
             jj = lv.Columns.Count
             For k = 2 To jj
-                j = f.CreateGraphics.MeasureString(lvi.SubItems(k - 1).Text, f.Font).Width
+                j = g.MeasureString(lvi.SubItems(k - 1).Text, f.Font).Width
                 If j > (maxw(k)) Then maxw(k) = j
             Next k
 
@@ -82,10 +83,11 @@ Friend Class frmAddModelicaModule
         i = 1
         For Each c In lv.Columns
             ' Widest text 120 px plus 30 px for "WWW" gives a 150 px column.
-            c.Width = maxw(i) + f.CreateGraphics.MeasureString("WWW", f.Font).Width
+            c.Width = maxw(i) + g.MeasureString("WWW", f.Font).Width
             i = i + 1
         Next
 
+        g.Dispose()
 
     End Sub
     Public Function ShowWindow(ByVal u As cUnit, ByVal owner As System.Windows.Forms.Form) As String
