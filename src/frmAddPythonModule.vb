@@ -45,6 +45,7 @@ Public Class frmAddPythonModule
         Dim j As Integer
         Dim c As System.Windows.Forms.ColumnHeader
         Dim lvi As System.Windows.Forms.ListViewItem
+        Dim g As System.Drawing.Graphics = f.CreateGraphics
 
         ' Slots run 1 to the column count and slot 0 is unused.
         ReDim Preserve maxw(lv.Columns.Count)
@@ -52,7 +53,7 @@ Public Class frmAddPythonModule
         'throought header
         i = 1
         For Each c In lv.Columns
-            j = f.CreateGraphics.MeasureString(c.Text, f.Font).Width
+            j = g.MeasureString(c.Text, f.Font).Width
             If j > (maxw(i)) Then maxw(i) = j
             i = i + 1
         Next
@@ -62,14 +63,14 @@ Public Class frmAddPythonModule
         For Each lvi In lv.Items
 
             'firts column
-            j = f.CreateGraphics.MeasureString(lvi.Text, f.Font).Width
+            j = g.MeasureString(lvi.Text, f.Font).Width
             If j > (maxw(1)) Then maxw(1) = j
 
 
             'subitems
             jj = lv.Columns.Count
             For k = 2 To jj
-                j = f.CreateGraphics.MeasureString(lvi.SubItems(k - 1).Text, f.Font).Width
+                j = g.MeasureString(lvi.SubItems(k - 1).Text, f.Font).Width
                 If j > (maxw(k)) Then maxw(k) = j
             Next k
 
@@ -79,9 +80,11 @@ Public Class frmAddPythonModule
 
         i = 1
         For Each c In lv.Columns
-            c.Width = maxw(i) + f.CreateGraphics.MeasureString("WWW", f.Font).Width
+            c.Width = maxw(i) + g.MeasureString("WWW", f.Font).Width
             i = i + 1
         Next
+
+        If g IsNot Nothing Then g.Dispose()
 
 
     End Sub
