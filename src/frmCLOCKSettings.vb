@@ -110,8 +110,10 @@ Friend Class frmCLOCKSettings
                 lstrVal = Replace(lstrVal, ",", ".")
                 lVal = Val(lstrVal)
 
-                If Not (lVal > 0.1) And lVal < 10000 Then
+                If Not (lVal > 0.1 And lVal <= 10000) Then
                     ltitle = mSetup.GetText(cmb.Tag) + vbNewLine + ltitle
+                    MsgBox(ltitle, MsgBoxStyle.Exclamation)
+                    Exit Sub
                 End If
 
                 cmb.Text = Str(lVal)
