@@ -73,6 +73,7 @@ Friend Class frmChangeIP
         If KeyAscii = 13 Then
             ' Enter moves focus to the next control as Tab would.
             SendKeys.Send(vbTab)
+            KeyAscii = 0
         End If
 
         eventArgs.KeyChar = Chr(KeyAscii)
