@@ -528,7 +528,7 @@ Friend Class frmDBBrowse
     Private Sub CollapseNodes(ByRef nd As System.Windows.Forms.TreeNode)
         On Error Resume Next
         Dim nn As System.Windows.Forms.TreeNode
-        For Each nn In tv.Nodes
+        For Each nn In If(nd.Parent Is Nothing, tv.Nodes, nd.Parent.Nodes)
             If nn.Parent Is nd.Parent And Not nn Is nd Then
                 nn.Collapse()
             End If
@@ -540,20 +540,20 @@ Friend Class frmDBBrowse
     Private Sub RemoveDispPacs()
         On Error Resume Next
         Dim nn As System.Windows.Forms.TreeNode
-        If tv.Nodes.ContainsKey("na_L") Then
-            nn = tv.Nodes.Item("na_L")
+        If tv.Nodes.Find("na_L", True).Length > 0 Then
+            nn = tv.Nodes.Find("na_L", True)(0)
             nn.Nodes.Clear()
         End If
 
         nn = Nothing
-        If tv.Nodes.ContainsKey("na_G") Then
-            nn = tv.Nodes.Item("na_G")
+        If tv.Nodes.Find("na_G", True).Length > 0 Then
+            nn = tv.Nodes.Find("na_G", True)(0)
             nn.Nodes.Clear()
         End If
 
         nn = Nothing
-        If tv.Nodes.ContainsKey("na_B") Then
-            nn = tv.Nodes.Item("na_B")
+        If tv.Nodes.Find("na_B", True).Length > 0 Then
+            nn = tv.Nodes.Find("na_B", True)(0)
             nn.Nodes.Clear()
         End If
 
