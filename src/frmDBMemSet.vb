@@ -27,8 +27,8 @@ Friend Class frmDBMemSet
 	
 	Private Sub UpdateTexts()
 		On Error Resume Next
-		' Size is held in bytes and shown in whole kB, e.g. 131072 bytes shows as "128".
-		Text1.Text = VB6.Format(mSetup.Size_Renamed / 1024#, "0")
+		' Size is held in bytes and shown in kB, e.g. 131072 bytes shows as "128" and 256 bytes as "0.25".
+		Text1.Text = CStr(mSetup.Size_Renamed / 1024#)
 	End Sub
 	
 	Private Sub cmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
