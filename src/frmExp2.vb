@@ -173,8 +173,6 @@ Friend Class frmExp2
         ' If no count differs, nothing is sent and mblnSaved stays False.
         If blnOK Then
 
-            mm.SaveModule()
-
             mm.CheckInConn(mm, False)
 
             mm.Changed = True
