@@ -13,7 +13,9 @@ Partial Friend Class frmMain
     Default ReadOnly Property TextWidth(ByVal sString As String) As Integer
         Get
             ' MeasureString gives a Single, which is rounded to a whole pixel count here.
-            TextWidth = CreateGraphics.MeasureString(sString, Font).Width
+            Using g As System.Drawing.Graphics = CreateGraphics()
+                TextWidth = g.MeasureString(sString, Font).Width
+            End Using
         End Get
     End Property
 
