@@ -103,6 +103,15 @@ Partial Friend Class frmMain
 
                 Mid(strNew, Len(strNew) - 3, 4) = ".mcd"
 
+                ' Returns 0 when every record passes, otherwise the line number of the first
+                ' failing record, which is shown to the user.
+                lRet = CheckSrecFileCHS(strTemp)
+
+                If lRet <> 0 Then
+                    MsgBox("Checksum error srecords in file. Line: " & lRet & vbNewLine & "Import of Firstdoc file failed.", MsgBoxStyle.Exclamation)
+                    Exit Sub
+                End If
+
 
                 ' Destroy current Unit data
                 CurrentUnit.t.Disconnect()
@@ -118,16 +127,6 @@ Partial Friend Class frmMain
                 ReDim GlobalFileSave.Texts.Text(0)
 
                 GlobalFileSave.SrecDump.Exists = False
-
-
-                ' Returns 0 when every record passes, otherwise the line number of the first
-                ' failing record, which is shown to the user.
-                lRet = CheckSrecFileCHS(strTemp)
-
-                If lRet <> 0 Then
-                    MsgBox("Checksum error srecords in file. Line: " & lRet & vbNewLine & "Import of Firstdoc file failed.", MsgBoxStyle.Exclamation)
-                    Exit Sub
-                End If
 
 
                 ' Reads from the original import file, not from the .mcd name.
