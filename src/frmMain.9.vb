@@ -351,10 +351,11 @@ Err_Renamed:
         Dim hCol As System.Windows.Forms.ColumnHeader
         Dim l As Integer = 1
         Dim i, w As Integer
+        Dim g As System.Drawing.Graphics = lv.CreateGraphics
 
         For Each hCol In lv.Columns
 
-            w = lv.CreateGraphics.MeasureString(hCol.Text, lv.Font).Width
+            w = g.MeasureString(hCol.Text, lv.Font).Width
             If w > maxColT(l) Then maxColT(l) = w
             l += 1
 
@@ -364,7 +365,7 @@ Err_Renamed:
             For i = 0 To nrSubs
                 ' Sub-item 0 is the item's own text, so the first column is sized by the item
                 ' label as well as its header.
-                w = lv.CreateGraphics.MeasureString(nodX.SubItems(i).Text, lv.Font).Width
+                w = g.MeasureString(nodX.SubItems(i).Text, lv.Font).Width
                 If w > maxColT(i + 1) Then maxColT(i + 1) = w
             Next
         Next
@@ -376,6 +377,7 @@ Err_Renamed:
             hCol.Width = maxColT(l) + 20
             l = l + 1
         Next
+        g.Dispose()
 
     End Sub
 
