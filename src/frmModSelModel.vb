@@ -33,11 +33,12 @@ Friend Class frmModSelModel
         Dim w1 As Integer
         Dim C As ColumnHeader
         Dim it As ListViewItem
+        Dim g As Graphics = f.CreateGraphics
 
         i = 1
         For Each C In lv.Columns
             'headings
-            w1 = f.CreateGraphics.MeasureString(C.Text, f.Font).Width
+            w1 = g.MeasureString(C.Text, f.Font).Width
             If w1 > W(i) Then
                 W(i) = w1
             End If
@@ -46,13 +47,13 @@ Friend Class frmModSelModel
 
 
         For Each it In lv.Items
-            w1 = f.CreateGraphics.MeasureString(it.Text, f.Font).Width
+            w1 = g.MeasureString(it.Text, f.Font).Width
             If w1 > W(1) Then
                 W(1) = w1
             End If
             ' Column x shows SubItems(x - 1), because subitem 0 is the item's own text.
             For x = 2 To lv.Columns.Count
-                w1 = f.CreateGraphics.MeasureString(it.SubItems(x - 1).Text, f.Font).Width
+                w1 = g.MeasureString(it.SubItems(x - 1).Text, f.Font).Width
                 If w1 > W(x) Then
                     W(x) = w1
                 End If
@@ -64,10 +65,11 @@ Friend Class frmModSelModel
             With C
                 ' The width of "WWW" is added as padding, e.g. widest text of 60 pixels gives 60
                 ' plus that width.
-                .Width = W(i) + f.CreateGraphics.MeasureString("WWW", f.Font).Width
+                .Width = W(i) + g.MeasureString("WWW", f.Font).Width
             End With
             i = i + 1
         Next
+        g.Dispose()
 
     End Sub
     'This will be called in default mode
