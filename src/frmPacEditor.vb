@@ -109,6 +109,7 @@ Friend Class frmPacEditor
         Dim key As String
         Dim result As Integer
         Dim blnEdit As Boolean
+        Dim oldPac As cPac = Nothing
         On Error Resume Next
         tmpPacname = txt(0).Text
         If Trim(tmpPacname) = "" Then
@@ -119,10 +120,11 @@ Friend Class frmPacEditor
         ' For SPAC only fields 1 to 4 are read, so dataArr(5) to dataArr(9) stay 0 and are stored
         ' as 0.
         If tmpMedia = "SPAC" Then
-            ' With On Error Resume Next, a failing CInt leaves i unchanged. Starting at -1 makes a
-            ' bad first field fail the range check.
+            ' With On Error Resume Next, a failing CInt leaves i unchanged. Setting -1 before each
+            ' field makes a bad field fail the range check.
             i = -1
             For j As Integer = 1 To 4
+                i = -1
                 i = CInt(txt(j).Text)
                 If i < 0 Or i > 255 Then
                     MsgBox("Incorrect value. (0-255)", MsgBoxStyle.Exclamation, Nothing)
@@ -134,6 +136,7 @@ Friend Class frmPacEditor
         Else
             i = -1
             For j As Integer = 1 To 9
+                i = -1
                 i = CInt(txt(j).Text)
                 If i < 0 Or i > 255 Then
                     MsgBox("Incorrect value. (0-255)", MsgBoxStyle.Exclamation, Nothing)
@@ -160,6 +163,8 @@ Friend Class frmPacEditor
             blnEdit = False
         Else
             blnEdit = True
+            oldPac = New cPac
+            CopyPacValues(mPac, oldPac)
         End If
         mPac.Media = cmbMedia(0).Text
         mPac.PacType = cmbMedia(1).Text
@@ -178,9 +183,15 @@ Friend Class frmPacEditor
         ' The three commands must run in this order. A nonzero result from either of the first two
         ' leaves the dialog open and unsaved. The third result is not checked.
         result = FirstGraph.module1.ExecuteCommand(25, mt, Me, 0, "", Nothing, Nothing, Nothing, Nothing)
-        If result <> 0 Then Exit Sub
+        If result <> 0 Then
+            UndoPacChanges(oldPac)
+            Exit Sub
+        End If
         result = FirstGraph.module1.ExecuteCommand(26, mt, Me, 0, ivnChar, Nothing, Nothing, Nothing, Nothing)
-        If result <> 0 Then Exit Sub
+        If result <> 0 Then
+            UndoPacChanges(oldPac)
+            Exit Sub
+        End If
         result = FirstGraph.module1.ExecuteCommand(17, mt, Me, 0, "", Nothing, Nothing, Nothing, Nothing)
         mblnSaved = True
         ' Hide, not Close, so ShowWindow resumes and can read mblnSaved.
@@ -191,6 +202,30 @@ Friend Class frmPacEditor
         On Error Resume Next
         mblnSaved = False
         Me.Hide()
+    End Sub
+
+    Private Sub CopyPacValues(ByVal src As cPac, ByVal dst As cPac)
+        dst.Media = src.Media
+        dst.OldMedia = src.OldMedia
+        dst.PacType = src.PacType
+        dst.PacName = src.PacName
+        dst.N_R0 = src.N_R0
+        dst.N_I0 = src.N_I0
+        dst.N_L0 = src.N_L0
+        dst.N_T0 = src.N_T0
+        dst.N_R = src.N_R
+        dst.N_I = src.N_I
+        dst.N_L = src.N_L
+        dst.N_T = src.N_T
+        dst.NrOfPacs = src.NrOfPacs
+    End Sub
+
+    Private Sub UndoPacChanges(ByVal oldPac As cPac)
+        If oldPac Is Nothing Then
+            mPac = Nothing
+        Else
+            CopyPacValues(oldPac, mPac)
+        End If
     End Sub
 
     Private Sub frmPacEditor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
