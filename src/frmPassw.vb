@@ -67,7 +67,7 @@ Friend Class frmPassw
 		mt = Nothing
 		mSys = Nothing
 		Me.Close()
-		Return Nothing
+		Return mblnSaved
 	End Function
 	
 	Private Sub Label1_Click()
