@@ -18,10 +18,11 @@ Friend Class frmSelList
 		Dim colContainer(lv.Columns.Count()) As Single
 		Dim itmTemp As System.Windows.Forms.ListViewItem
 		Dim ch As System.Windows.Forms.ColumnHeader
+		Dim g As System.Drawing.Graphics = f.CreateGraphics()
 		
 		i = 1
 		For	Each ch In lv.Columns
-			lngWidth = f.CreateGraphics.MeasureString(ch.Text, f.Font).Width()
+			lngWidth = g.MeasureString(ch.Text, f.Font).Width()
 			If lngWidth > colContainer(i) Then
 				colContainer(i) = lngWidth
 			End If
@@ -29,13 +30,13 @@ Friend Class frmSelList
 		Next ch
 		
 		For	Each itmTemp In lv.Items
-			lngWidth = f.CreateGraphics.MeasureString(itmTemp.Text, f.Font).Width()
+			lngWidth = g.MeasureString(itmTemp.Text, f.Font).Width()
 			If lngWidth > colContainer(1) Then
 				colContainer(1) = lngWidth
 			End If
 			
 			For intcol = 2 To lv.Columns.Count()
-				lngWidth = f.CreateGraphics.MeasureString(itmTemp.SubItems(intcol - 1).Text, f.Font).Width()
+				lngWidth = g.MeasureString(itmTemp.SubItems(intcol - 1).Text, f.Font).Width()
 				If lngWidth > colContainer(intcol) Then
 					colContainer(intcol) = lngWidth
 				End If
@@ -46,9 +47,10 @@ Friend Class frmSelList
 		For	Each ch In lv.Columns
 			' Each column gets its widest text plus the width of "WWW" as padding, so text is not
 			' cut off at the edge.
-			ch.Width = colContainer(i) + f.CreateGraphics.MeasureString("WWW", f.Font).Width()
+			ch.Width = colContainer(i) + g.MeasureString("WWW", f.Font).Width()
 			i = i + 1
 		Next ch
+		g.Dispose()
 		
 	End Sub
 	''' <summary>
