@@ -65,6 +65,7 @@ Partial Friend Class frmSetDesc
         ' Enter sends Tab, so it moves to the next field.
         If KeyAscii = 13 Then
             System.Windows.Forms.SendKeys.Send(vbTab)
+            KeyAscii = 0
         End If
         eventArgs.KeyChar = Chr(KeyAscii)
         If KeyAscii = 0 Then
