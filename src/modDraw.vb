@@ -284,8 +284,9 @@ Public colTexts As Collection
             Case 2 ' Integer
                 If IsNumeric(strVal) Then
                     Dim intvalue As Integer
+                    Err.Clear()
                     intvalue = CInt(strVal)
-                    If intvalue >= -32768 And intvalue <= 32767 Then
+                    If Err.Number = 0 And intvalue >= -32768 And intvalue <= 32767 Then
                         vValue = CShort(intvalue)
                         blnValue = True
                     End If
