@@ -482,6 +482,7 @@ Module modLog
                 lv.Columns(l1).Width = g.MeasureString(lv.Columns(l1).Text, lv.Font).Width
             End If
         Next
+        g.Dispose()
     End Sub
 
 
