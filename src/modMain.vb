@@ -1600,6 +1600,7 @@ Module modMain
                 Next
             Next
         End If
+        System.IO.File.Delete(filnam)
     End Sub
 
     Public Sub InitMc()
@@ -2515,8 +2516,7 @@ Module modMain
         Dim IdxStart As Integer = 0
 
         'Change these parameters
-        'The input file (text)
-        strFileName = "D:\temp\minfil.txt"
+        'The input file (text) is strFileName
 
 
         'Do read of file
