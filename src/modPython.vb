@@ -143,6 +143,7 @@ Module mPython
         Dim lines() As String
 
         lines = System.IO.File.ReadAllLines(filename)
+        System.IO.File.Delete(filename)
         Dim head As String
         head = lines(0)
         Dim itrans() As String
@@ -178,6 +179,7 @@ Public Class pdefs
         System.IO.File.WriteAllText(filename, My.Resources.python)
         Dim lines() As String
         lines = System.IO.File.ReadAllLines(filename)
+        System.IO.File.Delete(filename)
         Dim mmax As Integer
         Dim midx As Long
         Dim n As Integer
