@@ -293,7 +293,7 @@ Module modSetup
                 cData = CInt(strValue)
                 ' Example: TAB_SP with TabNr 1 gives "Value error. Range (5 - 8)".
                 cText = "Value error. Range (" & CStr(Tabs(SetupTab).Limits(TabNr).lMin) & " - " & CStr(Tabs(SetupTab).Limits(TabNr).lmax) & ")"
-                If cData < Tabs(SetupTab).Limits(TabNr).lMin Then
+                If Err.Number <> 0 Or cData < Tabs(SetupTab).Limits(TabNr).lMin Then
                     CheckValueSetup = False
                     Text = cText
                 ElseIf cData > Tabs(SetupTab).Limits(TabNr).lmax Then
