@@ -1840,6 +1840,7 @@ Module module1
             Case COMMAND_SEQERR_ACK
                 Call t.SendCommandSync(COMMAND_SEQERR_ACK, vbCr & "end" & vbCr, LEVEL_NOTCERTAIN, errnr, resp, retstr, owner, CStr(t.Unit) & ":" & CStr(t.prog) & ">>")
                 If errnr <> 0 Then
+                    ExecuteCommand = errnr
                     Exit Function
                 End If
 
@@ -1851,6 +1852,7 @@ Module module1
                     readStr = 1
 
                 Else
+                    ExecuteCommand = errnr
                     Exit Function
                 End If
 
