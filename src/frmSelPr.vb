@@ -83,6 +83,7 @@ Friend Class frmSelPr
 		' Enter moves on to the next field, as Tab does.
 		If KeyAscii = 13 Then
 			SendKeys.Send(vbTab)
+			KeyAscii = 0
 		End If
 		eventArgs.KeyChar = Chr(KeyAscii)
 		If KeyAscii = 0 Then
