@@ -99,4 +99,16 @@ Public Class CommTests
         Assert.Equal(0, ExecuteCommand(5, t, frm))
         Assert.Equal("stopped", CurrentUnit.Programs(FTYPE_PROGRAM & "7").MODE_TEXT)
     End Sub
+
+    <Fact>
+    Public Sub TimedOutReplyIsNotTakenIntoTheNextOne()
+        Connect()
+        Dim errnr As Integer, resp As String = "", ret As String = ""
+        ' The unit answers "o 99" with its prompt, never with the awaited one: 2 ticks, then 10001.
+        t.SendCommandSync(1, "o 99" & vbCr, 2, errnr, resp, ret, frm, "1:99>")
+        Assert.Equal(10001, errnr)
+        t.SendCommandSync(1, "dir" & vbCr, 100, errnr, resp, ret, frm, "1>")
+        Assert.Equal(0, errnr)
+        Assert.DoesNotContain("doesn't exist", ret)
+    End Sub
 End Class

@@ -128,6 +128,43 @@ Public Class FormsTests
         Assert.Equal("Output/Boolean", m.colrefs("pump").DirectionStringRef & "/" & m.colrefs("pump").DatatypeString)
     End Sub
 
+    <Fact>
+    Public Sub SetupDialogsSaveTheShownValuesAndRefuseOthers()
+        ' Offline (no session opened), saving sends nothing and succeeds.
+        ONLINE = False
+        ' Database memory: 1.5 kB is shown and saved as it is.
+        Dim m As New cDatabaseMem With {.Size_Renamed = 1536}
+        Dim d As New frmDBMemSet
+        Drive(d, Sub() d.cmdSave.PerformClick())
+        Assert.True(d.ShowWindow(m, Nothing, New TelnetConnection(d)))
+        Assert.Equal(1536, m.Size_Renamed)
+
+        ' Clocks: a base time of 0 and a text where 0 is allowed are refused; the highest base time
+        ' is taken.
+        InitSetups()
+        CurrentUnit = New cUnit
+        InitClockSetup(CurrentUnit)
+        Dim s As cSetup = CurrentUnit.colSetups("ha")
+        s.ValueVect = New Integer(1000) {}
+        s.ValueVect(0) = 10000 : s.ValueVect(1) = 10 : s.ValueVect(56) = 4 : s.ValueVect(57) = 20
+        Dim f As New frmCLOCKSettings
+        Dim stillOpen As New List(Of Boolean)
+        Drive(f, Sub()
+                     f._txt_0.Text = "0"
+                     f.cmdSave.PerformClick()
+                     stillOpen.Add(f.Visible)
+                     f._txt_0.Text = "10000"
+                     f._txt_4.Text = "abc"
+                     f.cmdSave.PerformClick()
+                     stillOpen.Add(f.Visible)
+                     f._txt_4.Text = "10"
+                     f.cmdSave.PerformClick()
+                 End Sub)
+        Assert.True(f.ShowWindow(s, Nothing, New TelnetConnection(f)))
+        Assert.Equal({True, True}, stillOpen)
+        Assert.Equal(10000, s.ValueVect(0))
+    End Sub
+
     ' The unit's answer to "fdump 1 1792 f<path>": the file as S-records of file 1792.
     Private Shared Function UnitFile(ByVal FileText As String) As String
         Dim b() As Byte = Text.Encoding.UTF8.GetBytes(" " & FileText)

@@ -158,4 +158,18 @@ Public Class ModelTests
         Assert.Equal(True, mo.GetWireF(1, 3, 2, 0).Value)
     End Sub
 
+
+    <Fact>
+    Public Sub TextFillingItsSlotAndUnknownEntriesDoNotStopTheDecoding()
+        LoadDefinitions()
+        ' A text of 41 characters leaves no closing zero in its slot.
+        Dim b(41) As Byte
+        For i As Integer = 1 To 41 : b(i) = 65 : Next
+        Dim text As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() GetText(b, 1))
+        Assert.True(text.Wait(5000))
+        Assert.Equal(New String("A"c, 41), text.Result)
+        ' An entry kind that the decoder does not know is passed over.
+        Dim m As cModule = NewModule(23, 1, 1)
+        Assert.True(Threading.Tasks.Task.Run(Sub() DecodeModule(New Byte() {80, 0}, m)).Wait(5000))
+    End Sub
 End Class

@@ -146,6 +146,8 @@ Public Class ProgramTests
             p.Answers.Enqueue(ProgramFixture.FileAnswer(notes))
             p.frm.mnuDownload.PerformClick()
             Assert.Equal({"Checksum error srecords in file. Line: 1" & vbNewLine & "Import of Firstdoc file failed."}, p.MessageBoxes)
+            ' The open project stays as it was.
+            Assert.Equal("Pump control 2", GetObjectDescription(5, 0, 0, 0, 0, 0, CurrentUnit))
         End Using
     End Sub
 

@@ -270,14 +270,21 @@ Public Class UnitJobsTests
         Using p As ProgramFixture = Started()
             p.frm.mnuConnecttoUnit.PerformClick()
             p.ClickNode("da1")
-            ' New pac: a list (the editor's default) LST of 5 pacs.
+            ' New pac: a list (the editor's default) LST of 5 pacs; a field that is not a number is
+            ' refused, also after a valid one (the clicks run after this answer, so the refusal's
+            ' message box is answered too).
             p.Answers.Enqueue(Function(f)
                                   Dim e As frmPacEditor = TryCast(f, frmPacEditor)
                                   If e Is Nothing Then Return False
                                   e.txt(0).Text = "LST"
                                   e.txt(5).Text = "2"
+                                  e.txt(6).Text = "x"
                                   e.txt(9).Text = "5"
-                                  e.cmdSave.PerformClick()
+                                  e.BeginInvoke(Sub()
+                                                    e.cmdSave.PerformClick()
+                                                    e.txt(6).Text = "0"
+                                                    e.cmdSave.PerformClick()
+                                                End Sub)
                                   Return True
                               End Function)
             p.frm.cmenuEdit.Show(p.frm.lv, 5, 5)
@@ -296,7 +303,7 @@ Public Class UnitJobsTests
             ' The session is back at the unit prompt: the next command is answered.
             Assert.Equal(0, ExecuteCommand(COMMAND_SPACE, CurrentUnit.t, p.frm))
             Assert.Equal(0, p.Answers.Count)
-            Assert.Empty(p.MessageBoxes)
+            Assert.Equal({"Incorrect value. (0-255)"}, p.MessageBoxes)
         End Using
     End Sub
 
