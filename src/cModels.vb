@@ -36,7 +36,7 @@ Friend Class cModels
         For i = 0 To lines.Length - 1
             If Trim(lines(i)) <> "" Then
                 f = Split(lines(i) & ";;;;;;", ";")
-                If Nr = 1792 Then
+                If Nr = MODELLIST_FILE Then
                     Dim m As New cModel
                     m.TagName = Trim(f(0))
                     m.ModelName = f(1)
@@ -57,14 +57,14 @@ Friend Class cModels
         Next
 
         Select Case Nr
-            Case 1792
+            Case MODELLIST_FILE
                 colModels = col
                 u.ModelListUpdated = True
-            Case 1793
+            Case MODEL_VARFILE
                 If LastModel Is Nothing Then Exit Sub
                 LastModel.colVars = col
                 LastModel.VarListUpdated = True
-            Case 1794
+            Case MODEL_REFFILE
                 If LastModel Is Nothing Then Exit Sub
                 LastModel.colrefs = col
                 LastModel.RefListUpdated = True

@@ -90,7 +90,7 @@ Partial Friend Class frmMain
         Select Case Mid(Node.Name, 1, 2)
             Case FTYPE_PROGRAMS
                 lv.ContextMenuStrip = cmenuEditPrograms
-                If ExecuteCommand(5, t, Me) = 0 Then UpdatePrograms(Nothing)
+                If ExecuteCommand(COMMAND_DIR, t, Me) = 0 Then UpdatePrograms(Nothing)
             Case FTYPE_DISPMEDIA
                 UpdCollapse = False
                 UpdateDispMedia(Node)
@@ -213,7 +213,7 @@ Partial Friend Class frmMain
 
     Private Sub mnuUpload_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuUpload.Click, mnuUpdate.Click
         On Error Resume Next
-        If ExecuteCommand(55, t, Me) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_UPLOAD, t, Me) <> 0 Then Exit Sub
         DecodeDir2()
         UpdateTree()
         If MsgBox("Application uploaded. Save project?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
@@ -225,37 +225,37 @@ Partial Friend Class frmMain
         On Error Resume Next
         If MsgBox(TextString(236), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
         Dim s As String = CreateSrecordDownload(0)
-        If ExecuteCommand(39, t, Me, 0) <> 0 Then Exit Sub
-        If ExecuteCommand(38, t, Me, 0, s) <> 0 Then Exit Sub
-        If ExecuteCommand(5, t, Me) = 0 Then UpdatePrograms(Nothing)
+        If ExecuteCommand(COMMAND_STARTLOAD_ALL, t, Me, 0) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_LOAD, t, Me, 0, s) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_DIR, t, Me) = 0 Then UpdatePrograms(Nothing)
     End Sub
 
     Private Sub mnuClear_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuClear.Click
         On Error Resume Next
         If MsgBox("Clear unit?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
-        ExecuteCommand(40, t, Me)
+        ExecuteCommand(COMMAND_CLEAR, t, Me)
         DRUnit()
     End Sub
 
     Private Sub mnub1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnub1.Click
-        ExecuteCommand(45, t, Me, 1)
+        ExecuteCommand(COMMAND_BACKUP, t, Me, 1)
     End Sub
 
     Private Sub mnub2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnub2.Click
         On Error Resume Next
         If MsgBox(TextString(466), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
-        ExecuteCommand(58, t, Me, 1)
+        ExecuteCommand(COMMAND_RESTORE, t, Me, 1)
         DRUnit()
         mnuConnecttoUnit_Click(mnuConnecttoUnit, New System.EventArgs())
     End Sub
 
     Private Sub mnuDumpB_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDumpB.Click
-        ExecuteCommand(56, t, Me)
+        ExecuteCommand(COMMAND_UPLOAD_BAREA, t, Me)
     End Sub
 
     Private Sub mnuLoadBArea_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuLoadBArea.Click, ToolStripMenuItem4.Click
         If Not GlobalFileSave.BattDump.Exists Then Exit Sub
-        ExecuteCommand(61, t, Me, 0, GlobalFileSave.BattDump.str1)
+        ExecuteCommand(COMMAND_DOWNLOAD_BAREA, t, Me, 0, GlobalFileSave.BattDump.str1)
     End Sub
 
     Private Sub ProgramCommand_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuPrun.Click, cmenuPStart.Click, mnuPStop.Click, cmenupStop.Click, mnuPLoad.Click, cmenupload.Click, mnuPUnload.Click, cmenupunload.Click, mnuPDOWN.Click
@@ -271,10 +271,10 @@ Partial Friend Class frmMain
         tmrLoadProg.Enabled = False
         Dim s As String = CreateSrecordDownload(mDownProg)
         If s = "" Then Exit Sub
-        If ExecuteCommand(39, t, Me, mDownProg) <> 0 Then Exit Sub
-        If ExecuteCommand(59, t, Me) <> 0 Then Exit Sub
-        If ExecuteCommand(38, t, Me, 0, s) <> 0 Then Exit Sub
-        If ExecuteCommand(5, t, Me) = 0 Then UpdatePrograms(Nothing)
+        If ExecuteCommand(COMMAND_STARTLOAD_ALL, t, Me, mDownProg) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_YES, t, Me) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_LOAD, t, Me, 0, s) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_DIR, t, Me) = 0 Then UpdatePrograms(Nothing)
     End Sub
 
     Private Sub SystemCommand_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SystemCommand.Opening
@@ -471,9 +471,9 @@ Partial Friend Class frmMain
         Dim OldPnr As Byte, NewPnr As Byte
         If GetObjectName() = "CPROGRAM" Then OldPnr = lv.FocusedItem.Tag.nr
         If Not frmSelPr.ShowWindow(OldPnr, NewPnr, Me) Then Exit Sub
-        If ExecuteCommand(54, t, Me, 0, TextString(202) & " " & OldPnr & " " & NewPnr & vbCr) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_COPY_PROGRAM, t, Me, 0, TextString(202) & " " & OldPnr & " " & NewPnr & vbCr) <> 0 Then Exit Sub
         CopyPaging(CurrentUnit, OldPnr, 0, NewPnr, 0)
-        If ExecuteCommand(5, t, Me) = 0 Then UpdatePrograms(Nothing)
+        If ExecuteCommand(COMMAND_DIR, t, Me) = 0 Then UpdatePrograms(Nothing)
     End Sub
 
     Private Sub cMenuPython_Opened(ByVal sender As Object, ByVal e As System.EventArgs) Handles cMenuPython.Opened
@@ -514,20 +514,20 @@ Partial Friend Class frmMain
         If GetObjectName() <> "CFILEDIR" Then Exit Sub
         Dim fd As cFileDir = lv.FocusedItem.Tag
         If MsgBox("Delete " & fd.FileName & " ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
-        If ExecuteCommand(65, t, Me, 0, fd.FolderPath & "/" & fd.FileName) = 0 Then UpdatePython(Nothing, LastPPATH)
+        If ExecuteCommand(COMMAND_FDEL, t, Me, 0, fd.FolderPath & "/" & fd.FileName) = 0 Then UpdatePython(Nothing, LastPPATH)
     End Sub
 
     Private Sub CreateDirectoryToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CreateDirectoryToolStripMenuItem.Click
         Dim sName As String = Trim(InputBox("Name of the new directory", "Create directory"))
         If sName = "" Then Exit Sub
-        If ExecuteCommand(67, t, Me, 0, LastPPATH & "/" & sName) = 0 Then UpdatePython(Nothing, LastPPATH)
+        If ExecuteCommand(COMMAND_FMKDIR, t, Me, 0, LastPPATH & "/" & sName) = 0 Then UpdatePython(Nothing, LastPPATH)
     End Sub
 
     Private Sub AddExistingFolderToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddExistingFolderToolStripMenuItem.Click
         Dim dlg As New FolderBrowserDialog
         If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
         Dim sPath As String = LastPPATH & "/" & System.IO.Path.GetFileName(dlg.SelectedPath)
-        If ExecuteCommand(67, t, Me, 0, sPath) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_FMKDIR, t, Me, 0, sPath) <> 0 Then Exit Sub
         For Each f As String In System.IO.Directory.GetFiles(dlg.SelectedPath)
             If UpLoadFileToXC05(t, Me, sPath & "/" & System.IO.Path.GetFileName(f), System.IO.File.ReadAllBytes(f)) <> 0 Then Exit For
         Next
@@ -559,8 +559,8 @@ Partial Friend Class frmMain
             BeginInvoke(New MethodInvoker(Sub() UpLoadFileToXC05(t, Me, m.ModelFilePath, b)))
             frmModelicaCMD.ShowWindow(sTagName, Me)
         End If
-        If ExecuteCommand(62, t, Me, 1792, "/home/pi/projects/modelica/modellist") <> 0 Then Exit Sub
-        CurrentUnit.Modelica.DecodeBytes(CurrentUnit, 1792)
+        If ExecuteCommand(COMMAND_SETUP_MODEL, t, Me, MODELLIST_FILE, "/home/pi/projects/modelica/modellist") <> 0 Then Exit Sub
+        CurrentUnit.Modelica.DecodeBytes(CurrentUnit, MODELLIST_FILE)
         Dim s As String = ""
         For Each o As cModel In CurrentUnit.Modelica.colModels
             If o.TagName <> sTagName Then s = s & o.TagName & ";" & o.ModelName & ";" & o.GUID & ";" & o.Description & ";" & o.ModelDefVer & ";" & o.VarDefVer & ";" & o.Enabled & vbLf
@@ -589,7 +589,7 @@ Partial Friend Class frmMain
         Dim m As cModel = lv.FocusedItem.Tag
         If MsgBox("Delete model " & m.TagName & " ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
         For Each sPath As String In New String() {m.ModelFilePath, m.VarPath, m.RefPath}
-            ExecuteCommand(65, t, Me, 0, sPath)
+            ExecuteCommand(COMMAND_FDEL, t, Me, 0, sPath)
         Next
         SendModel(m.TagName, "", Nothing)
     End Sub
@@ -597,7 +597,7 @@ Partial Friend Class frmMain
     Private Sub cMenuModelicaVars_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cMenuModelicaVars.Click
         Dim m As cModel = CurrentUnit.Modelica.LastModel
         If m Is Nothing Then Exit Sub
-        If ExecuteCommand(62, t, Me, 1793, m.VarPath) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_SETUP_MODEL, t, Me, MODEL_VARFILE, m.VarPath) <> 0 Then Exit Sub
         If frmModelicaChVar.ShowWindow(m, t, Me) Then UpdateModelicaVars(m)
     End Sub
 
@@ -630,14 +630,14 @@ Partial Friend Class frmMain
         On Error Resume Next
         Dim p As New cProgram
         If Not frmProgProps.ShowWindow(p, Me) Then Exit Sub
-        If ExecuteCommand(6, t, Me, p.nr) <> 0 Then Exit Sub
-        If ExecuteCommand(9, t, Me, p.nr) <> 0 Then Exit Sub
-        If ExecuteCommand(21, t, Me, 0, p.CreateEditString(False, False)) <> 0 Then Exit Sub
-        If ExecuteCommand(15, t, Me) <> 0 Then Exit Sub
-        If ExecuteCommand(16, t, Me) <> 0 Then Exit Sub
-        If ExecuteCommand(17, t, Me) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_PROGRAM_NEW, t, Me, p.nr) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_PROGRAM_OLD, t, Me, p.nr) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_PROGRAM_PROPS, t, Me, 0, p.CreateEditString(False, False)) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_QUIT_EDIT, t, Me) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_SAVE_PROGRAM, t, Me) <> 0 Then Exit Sub
+        If ExecuteCommand(COMMAND_QUIT_PROGRAM, t, Me) <> 0 Then Exit Sub
         SetObjectDescription(p.nr, 0, 0, 0, 0, 0, p.Description)
-        If ExecuteCommand(5, t, Me) = 0 Then UpdatePrograms(Nothing)
+        If ExecuteCommand(COMMAND_DIR, t, Me) = 0 Then UpdatePrograms(Nothing)
     End Sub
 
     Private Sub cmenuEditNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmenuEditNew.Click
@@ -658,8 +658,8 @@ Partial Friend Class frmMain
             Case "CPAC"
                 Dim p As cPac = lv.FocusedItem.Tag
                 If MsgBox("Delete pac " & p.PacName & " ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
-                If ExecuteCommand(25, t, Me) <> 0 Then Exit Sub
-                If ExecuteCommand(26, t, Me, 0, TextString(13) & vbCr & p.PacName & vbCr & p.Media & vbCr) = 0 Then ExecuteCommand(17, t, Me)
+                If ExecuteCommand(COMMAND_PAC, t, Me) <> 0 Then Exit Sub
+                If ExecuteCommand(COMMAND_EDIT_PAC, t, Me, 0, TextString(13) & vbCr & p.PacName & vbCr & p.Media & vbCr) = 0 Then ExecuteCommand(COMMAND_QUIT_PROGRAM, t, Me)
                 UpdatePacs()
         End Select
     End Sub

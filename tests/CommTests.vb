@@ -61,7 +61,7 @@ Public Class CommTests
     Public Sub ConnectListDownloadAndUploadProgram()
         Connect()
         Assert.True(t.Initated)
-        Assert.Equal(4, CurrentUnit.Controller_type)
+        Assert.Equal(DriveTypes.XC05, CurrentUnit.Controller_type)
 
         ' Download program 5 as tmrLoadProg does: fload, yes, S-records.
         Dim data() As Byte = {0, 1, 2, 3, 4, 250, 66}
@@ -70,16 +70,16 @@ Public Class CommTests
         f.SaveSrecords(True, False)
         CurrentUnit.colFiles.Add(f, "R5")
         Dim s As String = CreateSrecordDownload(5)
-        Assert.Equal(0, ExecuteCommand(39, t, frm, 5))
-        Assert.Equal(0, ExecuteCommand(59, t, frm))
-        Assert.Equal(0, ExecuteCommand(38, t, frm, 0, s))
+        Assert.Equal(0, ExecuteCommand(COMMAND_STARTLOAD_ALL, t, frm, 5))
+        Assert.Equal(0, ExecuteCommand(COMMAND_YES, t, frm))
+        Assert.Equal(0, ExecuteCommand(COMMAND_LOAD, t, frm, 0, s))
 
-        Assert.Equal(0, ExecuteCommand(5, t, frm))
+        Assert.Equal(0, ExecuteCommand(COMMAND_DIR, t, frm))
         Assert.Equal("unloaded", CurrentUnit.Programs(FTYPE_PROGRAM & "5").MODE_TEXT)
 
         ' Upload it back as the program opens it ("fdump 1 5").
         CurrentUnit.colFiles.Remove("R5")
-        Assert.Equal(0, ExecuteCommand(2, t, frm, 5, "", , False))
+        Assert.Equal(0, ExecuteCommand(COMMAND_DUMP, t, frm, 5, "", , False))
         Assert.Equal(data, CType(CurrentUnit.colFiles("R5"), cFile).ByteVect)
         Assert.Equal(0, MessageBoxes)
     End Sub
@@ -87,16 +87,16 @@ Public Class CommTests
     <Fact>
     Public Sub UnitRefusesToDeleteALoadedProgram()
         Connect()
-        Assert.Equal(0, ExecuteCommand(6, t, frm, 7))
+        Assert.Equal(0, ExecuteCommand(COMMAND_PROGRAM_NEW, t, frm, 7))
         ' Load as ProgramControl "PLOAD" does (o, load, q); the q turns the error table on.
-        Assert.Equal(0, ExecuteCommand(3, t, frm, 7))
-        Assert.Equal(0, ExecuteCommand(35, t, frm, 7))
-        Assert.Equal(0, ExecuteCommand(17, t, frm, 7))
+        Assert.Equal(0, ExecuteCommand(COMMAND_OLD, t, frm, 7))
+        Assert.Equal(0, ExecuteCommand(COMMAND_PROGRAMLOAD, t, frm, 7))
+        Assert.Equal(0, ExecuteCommand(COMMAND_QUIT_PROGRAM, t, frm, 7))
 
         ' 16 = "Executing program exists", shown in a message box.
-        Assert.Equal(16, ExecuteCommand(37, t, frm, 7))
+        Assert.Equal(16, ExecuteCommand(COMMAND_PROGRAMDELETE, t, frm, 7))
         Assert.Equal(1, MessageBoxes)
-        Assert.Equal(0, ExecuteCommand(5, t, frm))
+        Assert.Equal(0, ExecuteCommand(COMMAND_DIR, t, frm))
         Assert.Equal("stopped", CurrentUnit.Programs(FTYPE_PROGRAM & "7").MODE_TEXT)
     End Sub
 

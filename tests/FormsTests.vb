@@ -117,12 +117,12 @@ Public Class FormsTests
     Public Sub ModelListAndRefFilesFromTheUnitFillTheModels()
         InitSetups()
         Dim u As New cUnit
-        DecodeSRECSetupFile(UnitFile("tank;Tank;g-1;Water tank;1;2;1" & vbLf & "mix;Mixer;g-2;;1;1;0" & vbLf), u, 1792)
+        DecodeSRECSetupFile(UnitFile("tank;Tank;g-1;Water tank;1;2;1" & vbLf & "mix;Mixer;g-2;;1;1;0" & vbLf), u, MODELLIST_FILE)
         Assert.True(u.ModelListUpdated)
         Assert.Equal("Tank,Mixer", String.Join(",", u.Modelica.colModels.Cast(Of cModel).Select(Function(x) x.ModelName)))
 
         u.Modelica.LastModel = u.Modelica.colModels("tank")
-        DecodeSRECSetupFile(UnitFile("level;1;0" & vbLf & "temp;1;0" & vbLf & "pump;2;2" & vbLf), u, 1794)
+        DecodeSRECSetupFile(UnitFile("level;1;0" & vbLf & "temp;1;0" & vbLf & "pump;2;2" & vbLf), u, MODEL_REFFILE)
         Dim m As cModel = u.Modelica.colModels("tank")
         Assert.Equal({2, 1, 0}, {m.N(1, 0), m.N(2, 2), m.N(2, 1)})
         Assert.Equal("Output/Boolean", m.colrefs("pump").DirectionStringRef & "/" & m.colrefs("pump").DatatypeString)

@@ -45,7 +45,7 @@ Public Class ModDefTests
         b.Modules = New Collection
         p.Blocks.Add(b, "b11")
         m = New cModule
-        m.ModType = 52
+        m.ModType = Module_Types.DiPacModule
         GetModDef(m)
         b.Modules.Add(m, "ma4")
         p.GetBackwardRefName(1, 4, 2, 3, lModName, lSigName)

@@ -101,7 +101,7 @@ Friend Class ProgramFixture
         AppSettingsPath = Application.LocalUserAppDataPath
         LastInfo.Host = "127.0.0.1"
         LastInfo.PortNr = UnitPort
-        LastInfo.ControllerType = 4
+        LastInfo.ControllerType = DriveTypes.XC05
         LastInfo.LastFile = ""
         Dim ff As Integer = FreeFile()
         Directory.CreateDirectory(AppSettingsPath)

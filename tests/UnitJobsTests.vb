@@ -21,7 +21,7 @@ Public Class UnitJobsTests
 
     <Fact>
     Public Sub ConnectFromTheSearchAndTheMenuThenDisconnect()
-        Using p As ProgramFixture = Started(7300)
+        Using p As ProgramFixture = Started(CONTROLLER_PORT_XC05)
             ' The search finds the unit (answering at 127.0.0.1) and connects to the port it reports.
             Environment.SetEnvironmentVariable("FIRSTGRAPH_SEARCH_ADDRESS", "127.0.0.1")
             p.Answers.Enqueue(Function(f) f.GetType.Name = "frmSearchControllers2" AndAlso Press(CType(f, frmSearchControllers2).Command1))
@@ -34,11 +34,11 @@ Public Class UnitJobsTests
                                   s.mnuConnect.PerformClick()
                                   Return True
                               End Function)
-            CurrentUnit.Portnr = 23
+            CurrentUnit.Portnr = CONTROLLER_PORT_NORMAL
             p.frm.mnuSearchC.PerformClick()
             Assert.True(p.frm.Enabled)
             Assert.Equal(0, p.Answers.Count)
-            Assert.Equal(7300, CurrentUnit.Portnr)
+            Assert.Equal(CONTROLLER_PORT_XC05, CurrentUnit.Portnr)
             Assert.True(CurrentUnit.t.Initated)
             Assert.True(ONLINE)
             Assert.True(p.frm.tv.Nodes.Find("aa1", True).Length = 1)
@@ -85,7 +85,7 @@ Public Class UnitJobsTests
             p.frm.mnuPDOWN.PerformClick()
             ProgramFixture.DoEvents(200)
             CurrentUnit.colFiles.Remove("R5")
-            Assert.Equal(0, ExecuteCommand(2, CurrentUnit.t, p.frm, 5, "", , False))
+            Assert.Equal(0, ExecuteCommand(COMMAND_DUMP, CurrentUnit.t, p.frm, 5, "", , False))
             Assert.Equal(New Byte() {0, 9, 8}, CType(CurrentUnit.colFiles("R5"), cFile).ByteVect)
             Assert.Equal(0, p.Answers.Count)
             Assert.Empty(p.MessageBoxes)
@@ -244,7 +244,7 @@ Public Class UnitJobsTests
     ' unit has no such file.
     Private Shared Function Dump(ByVal p As ProgramFixture, ByVal nr As Integer) As Byte()
         If CurrentUnit.colFiles.Contains("R" & nr) Then CurrentUnit.colFiles.Remove("R" & nr)
-        Assert.Equal(0, ExecuteCommand(2, CurrentUnit.t, p.frm, nr, "", , False))
+        Assert.Equal(0, ExecuteCommand(COMMAND_DUMP, CurrentUnit.t, p.frm, nr, "", , False))
         If Not CurrentUnit.colFiles.Contains("R" & nr) Then Return Nothing
         Return CType(CurrentUnit.colFiles("R" & nr), cFile).ByteVect.Skip(1).ToArray
     End Function
