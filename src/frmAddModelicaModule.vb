@@ -100,7 +100,7 @@ Friend Class frmAddModelicaModule
 
         ' Blocks until a button hides the form. Any other close returns the empty string set
         ' above.
-        Compatibility.VB6.ShowForm(Me, 1, owner)
+        Compatibility.VB6.ShowForm(Me, Compatibility.VB6.FormShowConstants.Modal, owner)
 
         ' Keeps the form from holding the unit between calls.
         mUnit = Nothing

@@ -96,7 +96,7 @@ Public Class frmAddPythonModule
 
         ' Returns once a button hides the form. Closing it otherwise leaves the empty result set
         ' above.
-        Compatibility.VB6.ShowForm(Me, 1, owner)
+        Compatibility.VB6.ShowForm(Me, Compatibility.VB6.FormShowConstants.Modal, owner)
 
         Return mString
 

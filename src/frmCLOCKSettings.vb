@@ -22,7 +22,7 @@ Friend Class frmCLOCKSettings
 
         ' Blocks until Save or Cancel hides the form; ShowWindow then returns True only after the
         ' device command succeeded.
-        Compatibility.VB6.ShowForm(Me, 1)
+        Compatibility.VB6.ShowForm(Me, Compatibility.VB6.FormShowConstants.Modal)
 
         mSetup = Nothing
         mt = Nothing

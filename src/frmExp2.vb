@@ -47,7 +47,7 @@ Friend Class frmExp2
          i = i + 1
       Next dw
 
-        Compatibility.VB6.ShowForm(Me, 1, owner_Renamed)
+        Compatibility.VB6.ShowForm(Me, Compatibility.VB6.FormShowConstants.Modal, owner_Renamed)
 
       'UPGRADE_NOTE: Object mProg may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
       mProg = Nothing

@@ -39,7 +39,7 @@ Friend Class frmFirstDoc2
         UpdateDrawing()
         modLog.lvLog = lv
         TxtConvert.UpdateTexts(Me)
-        VB6.ShowForm(Me, 1, owner)
+        VB6.ShowForm(Me, VB6.FormShowConstants.Modal, owner)
     End Sub
 
     ''' <summary>

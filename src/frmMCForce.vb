@@ -31,7 +31,7 @@ Friend Class frmMCForce
         oMCUDP = Nothing
         oMCUDP = t.udpmc
         ' Blocks until tmr_Tick hides the form, so it closes only after a CommandResponse event.
-        Compatibility.VB6.ShowForm(Me, 1, owner)
+        Compatibility.VB6.ShowForm(Me, Compatibility.VB6.FormShowConstants.Modal, owner)
 
         tmr = Nothing
         ' Clearing the WithEvents field detaches these handlers from the connection's object.

@@ -18,7 +18,7 @@ Friend Class frmPr
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         ' ShowDialog blocks until the window is hidden or closed; mt is held only while it is
         ' shown.
-        Compatibility.VB6.ShowForm(Me, 1, owner_Renamed)
+        Compatibility.VB6.ShowForm(Me, Compatibility.VB6.FormShowConstants.Modal, owner_Renamed)
         mt = Nothing
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub

@@ -28,7 +28,7 @@ Friend Class frmProgProps
         _Option1_1.Checked = o.ptype <> 0
         _Option1_0.Checked = o.ptype = 0
 
-        Compatibility.VB6.ShowForm(Me, 1, owner)
+        Compatibility.VB6.ShowForm(Me, Compatibility.VB6.FormShowConstants.Modal, owner)
         If mblnSaved Then
             o.nr = CInt(txtNr.Text)
             o.cltype = cmbClock.SelectedIndex

@@ -22,7 +22,7 @@ Friend Class frmSearchControllers2
         mUnit = c
         mblnConnect = False
         ListView1.Items.Clear()
-        Compatibility.VB6.ShowForm(Me, 1, owner)
+        Compatibility.VB6.ShowForm(Me, Compatibility.VB6.FormShowConstants.Modal, owner)
         mt = Nothing
         mUnit = Nothing
         Return mblnConnect

@@ -15,7 +15,7 @@ Friend Class frmUnitProps
         txtDescription.Text = sDescription
         txtUnitNr.Text = CStr(lUnitNr)
 
-        Compatibility.VB6.ShowForm(Me, 1, owner)
+        Compatibility.VB6.ShowForm(Me, Compatibility.VB6.FormShowConstants.Modal, owner)
         If mblnSaved Then
             sHost = Trim(txtHost.Text)
             lPort = CInt(txtPort.Text)

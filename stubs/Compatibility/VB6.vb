@@ -40,7 +40,7 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
             Return Strings.Format(Expression, Style)
         End Function
 
-        Public Sub ShowForm(ByVal Form As Form, Optional ByVal Modal As Integer = 0, Optional ByVal OwnerForm As Form = Nothing)
+        Public Sub ShowForm(ByVal Form As Form, Optional ByVal Modal As Integer = FormShowConstants.Modeless, Optional ByVal OwnerForm As Form = Nothing)
             If Modal = FormShowConstants.Modal Then
                 ' Mono leaves the other forms disabled when a modal form ends by Hide, as the
                 ' converted forms do; they are enabled again here.
