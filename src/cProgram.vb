@@ -191,19 +191,19 @@ Friend Class cProgram
 
         On Error Resume Next
         Dim m As cModule
-        Dim lbl As cModule
+        Dim md As cModule
         Dim ModTyp As Integer
 
         m = Me.Blocks("b1" & BlockID)
         If m Is Nothing Then Exit Function
-        lbl = m.Modules("ma" & ModID)
-        If lbl Is Nothing Then Exit Function
+        md = m.Modules("ma" & ModID)
+        If md Is Nothing Then Exit Function
 
         On Error GoTo 0
 
-        ModTyp = lbl.ModType
+        ModTyp = md.ModType
 
-        lModName = lbl.ModName
+        lModName = md.ModName
         lSigName = ""
         ' 1 ROUT, 2 IOUT, 3 LOUT, 4 TOUT. Any other type leaves lSigName empty.
         Select Case DType

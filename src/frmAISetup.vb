@@ -215,7 +215,7 @@ Friend Class frmAISetup
 		fraDO.Visible = False
 		fraPos.Visible = False
 		
-		Dim diff As Boolean
+		Dim SingleEndedOffered As Boolean
 		Select Case mIOType
 			Case 1
 				lblType.Visible = True
@@ -236,7 +236,7 @@ Friend Class frmAISetup
 					
 					cmb.Items.Add(New VB6.ListBoxItem("Differential", 0))
 					If .SINGLEENDED Then
-						diff = True
+						SingleEndedOffered = True
 						cmb.Items.Add(New VB6.ListBoxItem("Single ended", 1))
 						fra(2).Visible = True
 					Else
@@ -258,9 +258,9 @@ Friend Class frmAISetup
 					End If
 				End With
 				
-				' diff is True only when the card offers Single ended. Otherwise the input type is
+				' SingleEndedOffered is True only when the card offers Single ended. Otherwise the input type is
 				' forced to 0, so the combo can only show Differential.
-				If diff = False Then
+				If SingleEndedOffered = False Then
 					
 					mb(iStart) = 0
 					

@@ -89,9 +89,9 @@ Friend Class frmCLOCKSettings
         Dim lRet As Integer
 
         Dim ltitle As String
-        Dim ltext As Integer
-        Dim ltyp As Integer
-        Dim lMode As Integer
+        Dim lTabNr As Integer
+        Dim lSetupID As Integer
+        Dim lLType As Integer
 
         Dim lVal As Single
         Dim lstrVal As String
@@ -101,7 +101,7 @@ Friend Class frmCLOCKSettings
         For Each cmb In txt
             lstr = cmb.Text
 
-            Call mSetup.GetSetupDef(cmb.Tag, ltext, ltyp, lMode)
+            Call mSetup.GetSetupDef(cmb.Tag, lTabNr, lSetupID, lLType)
 
             If cmb.Tag = "1" Then
                 lstrVal = cmb.Text
@@ -118,7 +118,7 @@ Friend Class frmCLOCKSettings
 
                 cmb.Text = Str(lVal)
             Else
-                If CheckValueSetup(mSetup.SetupTab, ltext, lMode, lstr, ltitle) = False Then
+                If CheckValueSetup(mSetup.SetupTab, lTabNr, lLType, lstr, ltitle) = False Then
                     ltitle = mSetup.GetText(cmb.Tag) + vbNewLine + ltitle
                     MsgBox(ltitle, MsgBoxStyle.Exclamation)
                     Exit Sub

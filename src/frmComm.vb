@@ -88,13 +88,13 @@ Friend Class frmComm
 		Dim s, Msg As String
 		
         '   Check input values
-        Dim index, dummy1, dummy2 As Integer
+        Dim TabNr, dummy1, LType As Integer
         ' Every entry is checked before any value is written, so one bad entry leaves mSetup
         ' unchanged.
         For Each t As System.Windows.Forms.TextBox In txt
             s = t.Text
-            mSetup.GetSetupDef(t.Tag, index, dummy1, dummy2)
-            If Not (CheckValueSetup(mSetup.SetupTab, index, dummy2, s, Msg)) Then
+            mSetup.GetSetupDef(t.Tag, TabNr, dummy1, LType)
+            If Not (CheckValueSetup(mSetup.SetupTab, TabNr, LType, s, Msg)) Then
                 Msg = mSetup.GetText(t.Tag) & vbNewLine & Msg
                 MsgBox(Msg, MsgBoxStyle.Exclamation)
                 Exit Sub
@@ -106,16 +106,16 @@ Friend Class frmComm
         ' are checked here, and saved below, only on CAN-bus drives.
         If CurrentUnit.Controller_type = DriveTypes.DT_ServoCan Then
             s = _txt_7.Text
-            mSetup.GetSetupDef(_txt_7.Tag, index, dummy1, dummy2)
-            If Not CheckValueSetup(mSetup.SetupTab, index, dummy2, s, Msg) Then
+            mSetup.GetSetupDef(_txt_7.Tag, TabNr, dummy1, LType)
+            If Not CheckValueSetup(mSetup.SetupTab, TabNr, LType, s, Msg) Then
                 Msg = mSetup.GetText(_txt_7.Tag) & vbNewLine & Msg
                 MsgBox(Msg, MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
 
             s = _txt_8.Text
-            mSetup.GetSetupDef(_txt_8.Tag, index, dummy1, dummy2)
-            If Not CheckValueSetup(mSetup.SetupTab, index, dummy2, s, Msg) Then
+            mSetup.GetSetupDef(_txt_8.Tag, TabNr, dummy1, LType)
+            If Not CheckValueSetup(mSetup.SetupTab, TabNr, LType, s, Msg) Then
                 Msg = mSetup.GetText(_txt_8.Tag) & vbNewLine & Msg
                 MsgBox(Msg, MsgBoxStyle.Exclamation)
                 Exit Sub

@@ -133,7 +133,7 @@ Friend Class frmExp2
         Dim dw As dWire, nr As Integer, i As Integer
         Dim ex() As Byte, nr2 As Byte
         Dim col As Collection
-        Dim blnOK As Boolean, m2 As cModule
+        Dim blnChanged As Boolean, m2 As cModule
         Dim res As Boolean
 
         On Error Resume Next
@@ -165,13 +165,13 @@ Friend Class frmExp2
                 dw.OldExpandNr = dw.ExpandNr
                 If dw.ExpandNr <> ex(nr) Then
                     mm.SetExpansions(dw, ex(nr), col)
-                    blnOK = True
+                    blnChanged = True
                 End If
             End If
         Next dw
 
         ' If no count differs, nothing is sent and mblnSaved stays False.
-        If blnOK Then
+        If blnChanged Then
 
             mm.CheckInConn(mm, False)
 

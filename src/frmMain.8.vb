@@ -112,7 +112,7 @@ Partial Friend Class frmMain
         If r <> 0 Then Exit Sub
 
 
-        If MCCPU.Exits = False Then
+        If MCCPU.Exists = False Then
             Exit Sub
         End If
 

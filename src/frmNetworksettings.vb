@@ -50,11 +50,11 @@ Friend Class frmNetworksettings
 		On Error Resume Next
 		
 		For	Each cmb In Me.cmb
-			Dim tSetupID, iType, lLimit As Integer
+			Dim tTabNr, iSetupID, lLType As Integer
 			' Cleared first so that repeated calls do not add the items twice.
 			cmb.Items.Clear()
-			mSetup.GetSetupDef(cmb.Tag, tSetupID, iType, lLimit)
-			FillCombo(cmb, 3, tSetupID)
+			mSetup.GetSetupDef(cmb.Tag, tTabNr, iSetupID, lLType)
+			FillCombo(cmb, 3, tTabNr)
 			' The list is filled first because a DropDownList only shows text that matches one of
 			' its items.
 			cmb.Text = mSetup.GetValueText(cmb.Tag)
@@ -100,17 +100,17 @@ Friend Class frmNetworksettings
 
         Dim xVal As String
         Dim lName As String
-        Dim tSetupID, iType, lLimit As Integer
+        Dim tTabNr, iSetupID, lLType As Integer
 
         'Check values
         For Each txt2 In Me.txt
 
             xVal = txt2.Text
-            Call mSetup.GetSetupDef((txt2.Tag), tSetupID, iType, lLimit)
+            Call mSetup.GetSetupDef((txt2.Tag), tTabNr, iSetupID, lLType)
 
             ' All boxes are checked before any value is copied, so a failed check leaves the setup
             ' unchanged and the dialog open.
-            If Not CheckValueSetup(mSetup.SetupTab, tSetupID, lLimit, xVal, lName) Then
+            If Not CheckValueSetup(mSetup.SetupTab, tTabNr, lLType, xVal, lName) Then
                 lName = mSetup.GetText(txt2.Tag) & vbNewLine & lName
                 MsgBox(lName, MsgBoxStyle.Exclamation)
                 Exit Sub
@@ -118,8 +118,8 @@ Friend Class frmNetworksettings
 
         Next txt2
 
-        mSetup.GetSetupDef(txtUnitNumber.Tag, tSetupID, iType, lLimit)
-        If Not CheckValueSetup(mSetup.SetupTab, tSetupID, lLimit, txtUnitNumber.Text, lName) Then
+        mSetup.GetSetupDef(txtUnitNumber.Tag, tTabNr, iSetupID, lLType)
+        If Not CheckValueSetup(mSetup.SetupTab, tTabNr, lLType, txtUnitNumber.Text, lName) Then
             lName = mSetup.GetText(txtUnitNumber.Tag) & vbNewLine & lName
             MsgBox(lName, MsgBoxStyle.Exclamation)
             Exit Sub

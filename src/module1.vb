@@ -994,7 +994,7 @@ Module module1
 
         On Error Resume Next
 
-        MCCPU.Exits = False
+        MCCPU.Exists = False
         MCCPU.FreeCapacityExist = False
         ' Initialize allocates fresh 256-entry arrays, so values from an earlier call are gone
         ' before the presets below.
@@ -1037,7 +1037,7 @@ Module module1
             ' culture.
             pos = InStr(1, str1, "priority", CompareMethod.Text)
             Do While pos > 0
-                MCCPU.Exits = True
+                MCCPU.Exists = True
                 line = GetCurrentLine(str1, pos)
                 GetBuffer(buf, line)
                 ' A failed CInt leaves nr at -1, so the Pri(-1) writes fail and are skipped.
@@ -1055,7 +1055,7 @@ Module module1
             ' the number and the fourth the load.
             pos = InStr(1, str1, "task", CompareMethod.Text)
             Do While pos > 0
-                MCCPU.Exits = True
+                MCCPU.Exists = True
                 line = GetCurrentLine(str1, pos)
                 GetBuffer(buf, line)
                 nr = -1
@@ -1088,7 +1088,7 @@ Module module1
 
             pos = InStr(1, str1, "priority", CompareMethod.Text)
             Do While pos > 0
-                MCCPU.Exits = True
+                MCCPU.Exists = True
                 line = GetCurrentLine(str1, pos)
                 GetBuffer(buf, line)
                 nr = -1
@@ -1103,7 +1103,7 @@ Module module1
             ' Here the second word is the task ID, the third the number and the fifth the load.
             pos = InStr(1, str1, "task", CompareMethod.Text)
             Do While pos > 0
-                MCCPU.Exits = True
+                MCCPU.Exists = True
                 line = GetCurrentLine(str1, pos)
                 GetBuffer(buf, line)
                 nr = -1

@@ -5,7 +5,7 @@ Partial Module module1
     ''' </summary>
     Structure typCpuLoad
 
-        Dim Exits As Boolean
+        Dim Exists As Boolean
         <VBFixedArray(255)> Dim Pri() As typCPU
         <VBFixedArray(255)> Dim Task() As typCPU
 
