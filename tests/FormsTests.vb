@@ -167,9 +167,8 @@ Public Class FormsTests
 
     ' The unit's answer to "fdump 1 1792 f<path>": the file as S-records of file 1792.
     Private Shared Function UnitFile(ByVal FileText As String) As String
-        Dim b() As Byte = Text.Encoding.UTF8.GetBytes(" " & FileText)
         Dim s As String = ""
-        SREC.CreateSrecords(b, s, 1792, 0, True, True)
+        SREC.CreateSrecords(Text.Encoding.UTF8.GetBytes(" " & FileText), s, 1792, 0, True, True)
         Return s & "1>"
     End Function
 

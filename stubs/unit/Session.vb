@@ -281,8 +281,7 @@ Friend Class Session
             Case "clear"
                 Ask(Sub(a)
                         If Not IsYes(a(0)) Then Say("command aborted") : Exit Sub
-                        Dim nr As Integer = U.UnitNr
-                        U.ResetFiles(nr)
+                        U.ResetFiles(U.UnitNr)
                         U.Restart("clear", True)
                     End Sub, "Filesystem will be cleared and system restarted ?")
             Case "backup"

@@ -56,7 +56,7 @@ Friend Class UnitState
         Next
         Files(1622) = Ints(301, {})
         Files(1539) = New Byte(81) {}
-        For Each i As Integer In {1570, 1623, 1624, 1625, 1626}
+        For Each i As Integer In {PASSWORD_FILE, 1623, 1624, 1625, 1626}
             Files(i) = New Byte() {0}
         Next
         Files(1632) = New Byte(653) {}
