@@ -84,7 +84,7 @@ Public Class frmAddPythonModule
             i = i + 1
         Next
 
-        If g IsNot Nothing Then g.Dispose()
+        g.Dispose()
 
 
     End Sub
