@@ -258,8 +258,8 @@ Friend Class frmAISetup
 					End If
 				End With
 				
-				' SingleEndedOffered is True only when the card offers Single ended. Otherwise the input type is
-				' forced to 0, so the combo can only show Differential.
+				' SingleEndedOffered is True only when the card offers Single ended. Otherwise the input
+				' type is forced to 0, so the combo can only show Differential.
 				If SingleEndedOffered = False Then
 					
 					mb(iStart) = 0

@@ -86,7 +86,6 @@ Public Class frmAddPythonModule
 
         g.Dispose()
 
-
     End Sub
     Public Function ShowWindow(ByVal owner As System.Windows.Forms.Form) As String
 

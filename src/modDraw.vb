@@ -284,7 +284,6 @@ Public colTexts As Collection
             Case 2 ' Integer
                 If IsNumeric(strVal) Then
                     Dim intvalue As Integer
-                    Err.Clear()
                     intvalue = CInt(strVal)
                     If Err.Number = 0 And intvalue >= -32768 And intvalue <= 32767 Then
                         vValue = CShort(intvalue)
