@@ -290,6 +290,7 @@ Public Class TextBoxCodeEditor : Inherits RichTextBox
         ' Selecting text scrolls the box, so the position is saved here and restored after
         ' colouring.
         Dim Line As Integer = VScrollPos
+        Dim selstart As Integer = Me.SelectionStart
         Me.SelectionStart = 1
         SelectionLength = Me.Text.Length
         SelectionBackColor = mTheme.Themes(enuEditorMode).BackColor
@@ -304,7 +305,9 @@ Public Class TextBoxCodeEditor : Inherits RichTextBox
         showMatch(Me.Text, Comment.regExpr, mTheme.Themes(enuEditorMode).Commentcolor, 0)
         showMatch(Me.Text, CommentFirst.regExpr, mTheme.Themes(enuEditorMode).CommentColorstart, 0)
 
-        'restore scroll position
+        'restore caret and scroll position
+        Me.SelectionStart = selstart
+        SelectionLength = 0
         VScrollPos = Line
 
         ' New typing takes the colour at the caret. Resetting here keeps it from inheriting the

@@ -71,15 +71,22 @@ Public Class FormsTests
     Public Sub PythonEditorReturnsTheEditedScriptWhenSavedOnClose()
         Dim f As New pEditor
         Dim script As String = "import os" & vbLf & "def run():" & vbLf & "    pass" & vbLf
+        Dim selected As Integer, keyword As Drawing.Color
         Drive(f, Sub()
                      f.Editor.Select(f.Editor.Text.IndexOf("pass"), 4)
                      f.Editor.SelectedText = "return 1"
                      f.DarkToolStripMenuItem.PerformClick()
+                     ' The recolouring leaves nothing selected and the last keyword in its colour.
+                     selected = f.Editor.SelectionLength
+                     f.Editor.Select(f.Editor.Text.IndexOf("return"), 6)
+                     keyword = f.Editor.SelectionColor
                      f.CloseToolStripMenuItem.PerformClick()
                  End Sub, "Yes")
         Assert.True(f.ShowWindow(script, "main.py", Nothing))
         Assert.Equal("import os" & vbLf & "def run():" & vbLf & "    return 1" & vbLf, script)
         Assert.True(f.DarkToolStripMenuItem.Checked)
+        Assert.Equal(0, selected)
+        Assert.Equal(f.Editor.ThemeColors.Themes(EditorModes.Dark).KeyWordColor, keyword)
     End Sub
 
     <Fact>
