@@ -1026,7 +1026,7 @@ Module SREC
     ''' <summary>
     ''' Reads the next-module links for a program that has already been decoded. Unlike the decoders
     ''' above, this walk starts at index 0 and reads sizes with Conv2USHORT in the given ByteOrder.
-    ''' After a header, the next record is taken to start cSize bytes further on.
+    ''' A header's size counts the header, so the next record starts cSize bytes after this one.
     ''' </summary>
     Public Sub DecodeSortingOrder(ByRef b() As Byte, ByRef mProg As cProgram, ByVal ByteOrder As Integer)
         Dim Counter As Integer
@@ -1088,7 +1088,7 @@ Module SREC
                             curMod.NextMo = nextcode
                         End If
                     End If
-                    Counter += cSize
+                    Counter = PosCounter + cSize
                 Case 87
                     current = 1
                     For i = 0 To WProps.WProp(current).Size_Renamed - 1
@@ -1099,7 +1099,7 @@ Module SREC
                     nextmodule = WProps.WProp(current).b(3)
                     nextcode = WProps.WProp(current).b(1)
                     cSize = Conv2USHORT(WProps.WProp(current).b(4), WProps.WProp(current).b(5), ByteOrder)
-                    Counter += cSize
+                    Counter = PosCounter + cSize
                     ' Same reason: a block ID not in mProg leaves curBlock Nothing, and the links
                     ' of its modules are then skipped.
                     curBlock = Nothing

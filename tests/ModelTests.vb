@@ -104,6 +104,10 @@ Public Class ModelTests
         Assert.True(w.mInv)
         w = CType(CType(d.Blocks("b12"), cModule).Modules("ma1"), cModule).GetWireF(1, 3, 1, 1)
         Assert.Equal({1, 1, 1, 3}, {w.BlID, w.ModuleID, w.Number, w.ExpNumber})
+        ' DecodeSortingOrder reads the next-module links again from the same bytes.
+        CType(b1.Modules("ma1"), cModule).NextMo = 0
+        DecodeSortingOrder(b, d, 0)
+        Assert.Equal(CByte(2), CType(b1.Modules("ma1"), cModule).NextMo)
 
         ' InitDefMods/GetNewMB: a module compiled low byte first is read back as a template (its
         ' wires; the header's next-module byte is not read there).
