@@ -2034,7 +2034,7 @@ Friend Class cFDDraw
         If Container Is Nothing Then Exit Sub
 
 
-        frm.Controls.Remove(scrPage)
+        Container.Controls.Remove(scrPage)
         scrPage = Nothing
 
         tmr.Enabled = False
@@ -2070,7 +2070,7 @@ Friend Class cFDDraw
         frm.Controls.Remove(scrH)
         scrH = Nothing
 
-        frm.Controls.Remove(pct)
+        Container.Controls.Remove(pct)
 
         Container.Image = Nothing
         frm = Nothing

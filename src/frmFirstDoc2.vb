@@ -29,7 +29,6 @@ Friend Class frmFirstDoc2
         mOffline = Offline
         HasChanges = False
         Text = "Program " & o.nr & If(Offline, " (backup)", "")
-        pctFD.Controls.Clear()
         fd = New cFDDraw
         fd.Init(Me, pctFD, "fd")
         fd.mProg = o

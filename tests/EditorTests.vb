@@ -125,6 +125,8 @@ Public Class EditorTests
 
         Assert.Equal({1, 2}, onPage)
         Assert.Equal({1, 2}, {hit.BlockID, hit.ModID})
+        ' Closing releases the drawing from its picture box, so the next program starts on an empty one.
+        Assert.Equal(0, f.pctFD.Controls.Count)
         Dim saved As cProgram = Nothing
         Assert.Equal(0, DecodeProgramBackup(CurrentUnit, 5, saved))
         Dim b1 As cModule = saved.Blocks("b11")
